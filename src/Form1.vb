@@ -129,30 +129,10 @@ Partial Public Class frmPrincipal
         End Try
     End Function
 
-    Private Function CaminhoDentroDaPasta(ByVal pastaBase As String, ByVal relativo As String) As Boolean
-        Try
-            If String.IsNullOrEmpty(relativo) Then Return False
-            Dim baseCompleta As String = Path.GetFullPath(pastaBase & "\").TrimEnd("\"c) & "\"
-            Dim destino As String = Path.GetFullPath(pastaBase & "\" & relativo)
-            Return destino.StartsWith(baseCompleta, StringComparison.OrdinalIgnoreCase)
-        Catch ex As Exception
-            Return False
-        End Try
-    End Function
-
     Public Sub AutoUpdateModulos_Contabil()
         Try
             Dim erro$ = ""
 
-            If Directory.Exists(My.Application.Info.DirectoryPath & "\UPDATE") Then
-                Try
-                    Directory.Delete(My.Application.Info.DirectoryPath & "\UPDATE", True)
-                Catch ex As Exception
-                    MsgBox("Erro ao excluir a pasta `UPDATE`!" & vbNewLine & vbNewLine & _
-                       ex.Message, MsgBoxStyle.Exclamation)
-                    Exit Sub
-                End Try
-            End If
 
             For Each asb As AssemblyInfo In assemblies_Contabil
                 erro = DownloadFile(String.Concat(caminhoAutoUpdate, TrataNomeAssembly(asb.assembly), "/", "update.dat"), String.Concat(My.Application.Info.DirectoryPath, "\UPDATE\", TrataNomeAssembly(asb.assembly), "\update.dat"), Nothing, Nothing, Nothing, 0, "", "", "")

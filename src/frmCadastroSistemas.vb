@@ -166,7 +166,7 @@ Public Class frmCadastroSistemas
             If rsConsulta.RecordCount > 0 Then
                 ' The image goes through a file in the program folder so ADODB.Stream can load it
                 ' as binary bytes for the field.
-                Dim localArquivo As String = My.Application.Info.DirectoryPath & "\qwerty.tmp"
+                Dim localArquivo As String = Path.Combine(My.Application.Info.DirectoryPath, "qwerty.tmp")
                 pbLogotipo.Image.Save(localArquivo)
                 Dim streamBinaria As New ADODB.Stream
                 streamBinaria.Type = StreamTypeEnum.adTypeBinary

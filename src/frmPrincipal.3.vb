@@ -161,12 +161,6 @@ Partial Public Class frmPrincipal
         Return versionInfo.FileMajorPart & "." & versionInfo.FileMinorPart & "." & versionInfo.FileBuildPart & "." & versionInfo.FilePrivatePart
     End Function
 
-    Private Function CaminhoDentroDaPasta(ByVal pastaBase As String, ByVal caminhoRelativo As String) As Boolean
-        Dim baseCompleta As String = Path.GetFullPath(pastaBase).TrimEnd("\"c) & "\"
-        Dim destino As String = Path.GetFullPath(pastaBase & "\" & caminhoRelativo)
-        Return destino.StartsWith(baseCompleta, StringComparison.OrdinalIgnoreCase)
-    End Function
-
     Public Sub ListarArquivosPasta(ByVal pCaminho As String, ByRef pArquivos() As String)
 
         Try
@@ -234,6 +228,15 @@ Partial Public Class frmPrincipal
         End Try
     End Sub
 
+
+    Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick
+        AtualizaStatusModulo()
+        AtualizaStatusModulo_Administrativo()
+        AtualizaStatusModulo_Comercial()
+        AtualizaStatusModulo_Atendimento()
+        AtualizaStatusModulo_DeptoTecnico()
+        AtualizaStatusModulo_Contabil()
+    End Sub
 
     Private Sub CheckUpdate(ByVal verificacaoInicial As Boolean)
 
@@ -409,6 +412,10 @@ Partial Public Class frmPrincipal
                     Do While Not rsConsulta.EOF
                         Dim strSistema As String = Path.GetFileNameWithoutExtension(rsConsulta.Fields("caminho_exe").Value.ToString)
                         Dim strBusca As Integer = Process.GetProcessesByName(strSistema).Count
+
+                        If strBusca = 0 Then
+                            assemblies.Add(New AssemblyInfo With {.assembly = strSistema, .path = Path.GetDirectoryName(rsConsulta.Fields("caminho_exe").Value.ToString), .index = rsConsulta.AbsolutePosition() - 1})
+                        End If
 
                         If IsDBNull(rsConsulta.Fields("icone").Value) = False Then
                             img = rsConsulta.Fields("icone").Value

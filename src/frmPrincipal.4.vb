@@ -4,11 +4,6 @@ Imports System.Runtime.InteropServices
 Partial Public Class frmPrincipal
     Inherits System.Windows.Forms.Form
 
-    <DllImport("uxtheme.dll", CharSet:=CharSet.Unicode)>
-    Public Shared Function SetWindowTheme(ByVal hWnd As IntPtr, ByVal textSubAppName As String, ByVal textSubIdList As String) _
-       As Integer
-    End Function
-
 #Region "CARREGA SISTEMAS"
     Private Sub sCarregaAdministrativo()
         Try
@@ -136,7 +131,8 @@ Partial Public Class frmPrincipal
                         Dim count As Integer = Process.GetProcessesByName(divAssy).Count()
 
                         If count = 0 Then
-                            '' não exibir nada
+                            assemblies_Atendimento.Add(New AssemblyInfo With {.assembly = divAssy, .path = Path.GetDirectoryName(rs("caminho_exe").Value.ToString),
+                                .index = rs.AbsolutePosition() - 1})
                         End If
 
                         If Not IsDBNull(rs("icone").Value) Then
@@ -214,7 +210,8 @@ Partial Public Class frmPrincipal
                         Dim count As Integer = Process.GetProcessesByName(divAssy).Count()
 
                         If count = 0 Then
-                            '' não exibir nada
+                            assemblies_Comercial.Add(New AssemblyInfo With {.assembly = divAssy, .path = Path.GetDirectoryName(rs("caminho_exe").Value.ToString),
+                                .index = rs.AbsolutePosition() - 1})
                         End If
 
                         If Not IsDBNull(rs("icone").Value) Then
@@ -292,7 +289,8 @@ Partial Public Class frmPrincipal
                         Dim count As Integer = Process.GetProcessesByName(divAssy).Count()
 
                         If count = 0 Then
-                            '' não exibir nada
+                            assemblies_DeptoTecnico.Add(New AssemblyInfo With {.assembly = divAssy, .path = Path.GetDirectoryName(rs("caminho_exe").Value.ToString),
+                                .index = rs.AbsolutePosition() - 1})
                         End If
 
                         If Not IsDBNull(rs("icone").Value) Then
@@ -370,7 +368,8 @@ Partial Public Class frmPrincipal
                         Dim count As Integer = Process.GetProcessesByName(divAssy).Count()
 
                         If count = 0 Then
-                            '' não exibir nada
+                            assemblies_Contabil.Add(New AssemblyInfo With {.assembly = divAssy, .path = Path.GetDirectoryName(rs("caminho_exe").Value.ToString),
+                                .index = rs.AbsolutePosition() - 1})
                         End If
 
                         If Not IsDBNull(rs("icone").Value) Then

@@ -92,15 +92,6 @@ Partial Public Class frmPrincipal
 
             Dim V_Status_download As String = ""
 
-            If Directory.Exists(My.Application.Info.DirectoryPath & "\UPDATE") Then
-                Try
-                    Directory.Delete(My.Application.Info.DirectoryPath & "\UPDATE", True)
-                Catch ex As Exception
-                    MsgBox("Erro ao excluir a pasta `UPDATE`!" & vbNewLine & vbNewLine & ex.Message, vbExclamation)
-                    Exit Sub
-                End Try
-            End If
-
             For Each assembly In assemblies_Administrativo
                 Dim caminho_update As String = caminhoAutoUpdate & TrataNomeAssembly(assembly.assembly) & "/update.dat"
                 Dim caminho_update_local As String = My.Application.Info.DirectoryPath & "\UPDATE\" & TrataNomeAssembly(assembly.assembly) & "\update.dat"
@@ -127,15 +118,6 @@ Partial Public Class frmPrincipal
         Try
 
             Dim V_Status_download As String = ""
-
-            If Directory.Exists(My.Application.Info.DirectoryPath & "\UPDATE") Then
-                Try
-                    Directory.Delete(My.Application.Info.DirectoryPath & "\UPDATE", True)
-                Catch ex As Exception
-                    MsgBox("Erro ao excluir a pasta `UPDATE`!" & vbNewLine & vbNewLine & ex.Message, vbExclamation)
-                    Exit Sub
-                End Try
-            End If
 
             For Each assembly In assemblies_Comercial
                 Dim caminho_update As String = caminhoAutoUpdate & TrataNomeAssembly(assembly.assembly) & "/update.dat"
@@ -164,15 +146,6 @@ Partial Public Class frmPrincipal
 
             Dim V_Status_download As String = ""
 
-            If Directory.Exists(My.Application.Info.DirectoryPath & "\UPDATE") Then
-                Try
-                    Directory.Delete(My.Application.Info.DirectoryPath & "\UPDATE", True)
-                Catch ex As Exception
-                    MsgBox("Erro ao excluir a pasta `UPDATE`!" & vbNewLine & vbNewLine & ex.Message, vbExclamation)
-                    Exit Sub
-                End Try
-            End If
-
             For Each assembly In assemblies_Atendimento
                 Dim caminho_update As String = caminhoAutoUpdate & TrataNomeAssembly(assembly.assembly) & "/update.dat"
                 Dim caminho_update_local As String = My.Application.Info.DirectoryPath & "\UPDATE\" & TrataNomeAssembly(assembly.assembly) & "\update.dat"
@@ -199,15 +172,6 @@ Partial Public Class frmPrincipal
         Try
 
             Dim V_Status_download As String = ""
-
-            If Directory.Exists(My.Application.Info.DirectoryPath & "\UPDATE") Then
-                Try
-                    Directory.Delete(My.Application.Info.DirectoryPath & "\UPDATE", True)
-                Catch ex As Exception
-                    MsgBox("Erro ao excluir a pasta `UPDATE`!" & vbNewLine & vbNewLine & ex.Message, vbExclamation)
-                    Exit Sub
-                End Try
-            End If
 
             For Each assembly In assemblies_DeptoTecnico
                 Dim caminho_update As String = caminhoAutoUpdate & TrataNomeAssembly(assembly.assembly) & "/update.dat"

@@ -6,12 +6,6 @@ Imports adodb
 Partial Public Class frmPrincipal
     Inherits System.Windows.Forms.Form
 
-    Declare Unicode Function GetShortPathName Lib "kernel32.dll" Alias "GetShortPathNameW" _
- (ByVal longPath As String, _
- <MarshalAs(UnmanagedType.LPTStr)> ByVal ShortPath As System.Text.StringBuilder, _
- <MarshalAs(UnmanagedType.U4)> ByVal bufferSize As Integer) As Integer
-
-
     Public Function ExecutarAtualizacao_Atendimento(ByVal assembly As String, ByVal systemPath As String, ByVal indexAssembly As Integer, ByRef mensagem As String) As Boolean
         Try
 
@@ -400,16 +394,6 @@ Partial Public Class frmPrincipal
             MessageBox.Show("Ocorreu o Erro: " & Err.Description & " - Rotina: ExecutarAtualizacao_DeptoTecnico", "Aviso de Erro", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
 
-    End Function
-
-    Private Function CaminhoDentroDaPasta(ByVal pasta As String, ByVal relativo As String) As Boolean
-        Try
-            Dim baseCompleta As String = Path.GetFullPath(pasta).TrimEnd("\"c) & "\"
-            Dim alvo As String = Path.GetFullPath(pasta & "\" & relativo)
-            Return alvo.StartsWith(baseCompleta, StringComparison.OrdinalIgnoreCase)
-        Catch ex As Exception
-            Return False
-        End Try
     End Function
 
     Private Sub lvSistemasContabil_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles lvSistemasContabil.DoubleClick

@@ -24,12 +24,6 @@ Partial Public Class frmPrincipal
     Private assemblies_Contabil As New List(Of AssemblyInfo)
 
     ''' <summary>
-    ''' bufferSize is the capacity of ShortPath in characters. A return of 0 means failure. A return
-    ''' larger than bufferSize is the size needed, and ShortPath then holds no usable path.
-    ''' </summary>
-    Declare Unicode Function GetShortPathName Lib "kernel32.dll" Alias "GetShortPathNameW" (<MarshalAs(UnmanagedType.VBByRefStr)> ByRef longPath As String, <MarshalAs(UnmanagedType.LPTStr)> ByVal ShortPath As StringBuilder, <MarshalAs(UnmanagedType.U4)> ByVal bufferSize As Integer) As Integer
-
-    ''' <summary>
     ''' Returns an HRESULT, 0 on success. hWnd must already exist, so call this only once the
     ''' control has its handle.
     ''' </summary>

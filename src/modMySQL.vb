@@ -30,11 +30,13 @@ Module modMySQL
         End Try
     End Function
 
-    Public Function Consultar(ByVal sql As String, ByRef rs As ADODB.Recordset) As Boolean
+    Public Function Consultar(ByVal sql As String, ByRef rs As ADODB.Recordset, ByVal ParamArray parametros() As Object) As Boolean
         Try
             dbCommand.ActiveConnection = dbConnection
             dbCommand.CommandType = ADODB.CommandTypeEnum.adCmdText
             dbCommand.CommandText = sql
+            dbCommand.Parameters.Clear()
+            dbCommand.Parameters.AddRange(parametros)
             rs.LockType = ADODB.LockTypeEnum.adLockOptimistic
             rs.CursorType = ADODB.CursorTypeEnum.adOpenKeyset
             rs.CursorLocation = ADODB.CursorLocationEnum.adUseClientBatch
@@ -45,9 +47,9 @@ Module modMySQL
         End Try
     End Function
 
-    Public Function Executar(ByVal sql As String) As Boolean
+    Public Function Executar(ByVal sql As String, ByVal ParamArray parametros() As Object) As Boolean
         Try
-            dbConnection.Execute(sql)
+            dbConnection.Execute(sql, parametros)
             Executar = True
         Catch ex As Exception
             MsgBox(ex.Message)
@@ -55,7 +57,7 @@ Module modMySQL
         End Try
     End Function
 
-    Public Sub FillDataGrid(ByVal sql As String, ByRef pDataGridView As DataGridView)
+    Public Sub FillDataGrid(ByVal sql As String, ByRef pDataGridView As DataGridView, ByVal ParamArray parametros() As Object)
         On Error GoTo err_FillDataGrid
         Dim oConnStr As String
         Dim oConn As System.Data.Odbc.OdbcConnection
@@ -71,6 +73,9 @@ Module modMySQL
         oConn = New System.Data.Odbc.OdbcConnection(oConnStr)
         oConn.Open()
         objDt = New System.Data.Odbc.OdbcDataAdapter(sql, oConn)
+        For Each parametro As Object In parametros
+            objDt.SelectCommand.Parameters.AddWithValue("", parametro)
+        Next
         objDs = New System.Data.DataSet("Pesquisa")
         objDt.Fill(objDs, "principal")
         pDataGridView.DataSource = objDs.Tables(0)
