@@ -4,6 +4,9 @@ set -e
 cd "$(dirname "$0")"
 bash .ci/instalar.sh
 dotnet build tests/Tests.vbproj -nologo -v q
+# Os testes usam um MariaDB só deles (outra pasta e porta), sem tocar nos dados de ./iniciar.sh.
+export LAUNCHER_DB_DIR=/tmp/launcher-testes-mariadb LAUNCHER_DB_PORT=3307
+rm -f tests/bin/Debug/mysql.cfg
 source .ci/ambiente.sh "$PWD/tests/bin/Debug"
 cd tests/bin/Debug
 export MONO_IOMAP=all

@@ -190,8 +190,11 @@ Public Class PrincipalTests
                           End Sub
             xdotool("search --sync --name ""Launcher - Login"" windowfocus --sync sleep 2 type --delay 100 admin")
             xdotool("key --delay 100 Tab a d m i n Return")
-            xdotool("search --sync --name ""^DDSystem"" windowfocus --sync mousemove --window %1 55 14 click 1 sleep 1 key Up Return")
-            Assert.True(programa.WaitForExit(20000))
+            For tentativa = 1 To 3
+                xdotool("search --sync --name ""^DDSystem"" windowfocus --sync sleep 2 mousemove --window %1 55 14 click 1 sleep 1 mousemove --window %1 63 88 click 1")
+                If programa.WaitForExit(5000) Then Exit For
+            Next
+            Assert.True(programa.HasExited)
         Finally
             If Not programa.HasExited Then programa.Kill()
         End Try
