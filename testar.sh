@@ -10,4 +10,4 @@ rm -f tests/bin/Debug/mysql.cfg
 source .ci/ambiente.sh "$PWD/tests/bin/Debug"
 cd tests/bin/Debug
 export MONO_IOMAP=all
-xvfb-run -a -s "-screen 0 1366x768x24" mono "${NUGET_PACKAGES:-$HOME/.nuget/packages}/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe" Tests.dll -parallel none -noshadow
+xvfb-run -a -s "-screen 0 1366x768x24" mono "${NUGET_PACKAGES:-$HOME/.nuget/packages}/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe" Tests.exe -parallel none -noshadow

@@ -36,7 +36,7 @@ Partial Public Class frmPrincipal
                     If versao(0) = "0" And versao(1) = "0" And versao(2) = "0" And versao(3) = "0" Then
                         If data_arquivos >= File.GetLastWriteTimeUtc(systemPath & "\" & arquivo) Then total_arquivos += 1
                     Else
-                        If linha(1) > GetFileVersion(systemPath & "\" & arquivo) Then total_arquivos += 1
+                        If New Version(linha(1)) > New Version(GetFileVersion(systemPath & "\" & arquivo)) Then total_arquivos += 1
                     End If
                 Else
                     total_arquivos += 1
@@ -69,7 +69,7 @@ Partial Public Class frmPrincipal
                             End If
                         End If
                     Else
-                        If linha(1) > GetFileVersion(systemPath & "\" & arquivo) Then
+                        If New Version(linha(1)) > New Version(GetFileVersion(systemPath & "\" & arquivo)) Then
                             erro = DownloadFile(String.Concat(caminhoAutoUpdate, assembly, "/", Replace(arquivo, "\", "/")), String.Concat(My.Application.Info.DirectoryPath, "\UPDATE\", assembly, "\", arquivo), pBarArquivo, Nothing, Nothing, 0, "", "", "")
                             pBarGeral.PerformStep()
                             lvSistemasContabil.Items(indexAssembly).SubItems(2).Text = "Atualizando módulo (" & Math.Round(pBarGeral.Value / pBarGeral.Maximum * 100, 0) & "%)"

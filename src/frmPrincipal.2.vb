@@ -264,11 +264,11 @@ Partial Public Class frmPrincipal
                     If lvsAtualizados.Items.Count > 0 Then
                         For Each item As ListViewItem In lvsAtualizados.Items
                             Dim sistema1 As String = item.SubItems(0).Text
-                            Dim part1 As Object = Split(sistema1, "-")
+                            Dim part1 As Object = Split(sistema1, New String(" "c, 100) & "-")
                             sistema1 = part1(1)
 
                             Dim sistema2 As String = lvSistemas.Items([assembly].index).SubItems(1).Text
-                            Dim part2 As Object = Split(sistema2, "-")
+                            Dim part2 As Object = Split(sistema2, New String(" "c, 100) & "-")
                             sistema2 = part2(1)
 
                             If sistema2 = sistema1 Then

@@ -40,7 +40,7 @@ Partial Public Class frmPrincipal
                             totalArquivos += 1
                         End If
                     Else
-                        If arrArquivo(1) > GetFileVersion(systemPath & "\" & caminho) Then
+                        If New Version(arrArquivo(1)) > New Version(GetFileVersion(systemPath & "\" & caminho)) Then
                             totalArquivos += 1
                         End If
                     End If
@@ -80,7 +80,7 @@ Partial Public Class frmPrincipal
                             End If
                         End If
                     Else
-                        If arrArquivo(1) > GetFileVersion(systemPath & "\" & caminho) Then
+                        If New Version(arrArquivo(1)) > New Version(GetFileVersion(systemPath & "\" & caminho)) Then
                             strDownload = DownloadFile(caminhoAutoUpdate & assembly & "/" & Replace(caminho, "\", "/"), My.Application.Info.DirectoryPath & "\UPDATE\" & assembly & "\" & caminho, pBarArquivo, Nothing, Nothing, 0, "", "", "")
                             '
                             pBarGeral.PerformStep()

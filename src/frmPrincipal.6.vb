@@ -34,7 +34,7 @@ Partial Public Class frmPrincipal
                             mCount += 1
                         End If
                     Else
-                        If aUpdateClient(1) > GetFileVersion(systemPath & "\" & Uupdate) Then
+                        If New Version(aUpdateClient(1)) > New Version(GetFileVersion(systemPath & "\" & Uupdate)) Then
                             mCount += 1
                         End If
                     End If
@@ -66,7 +66,7 @@ Partial Public Class frmPrincipal
                             End If
                         End If
                     Else
-                        If aUpdateClient(1) > GetFileVersion(systemPath & "\" & Uupdate) Then
+                        If New Version(aUpdateClient(1)) > New Version(GetFileVersion(systemPath & "\" & Uupdate)) Then
                             resultDownload = modPrincipal.DownloadFile(modPrincipal.caminhoAutoUpdate & assembly & "/" & Replace(Uupdate, "\", "/"), My.Application.Info.DirectoryPath & "\UPDATE\" & assembly & "\" & Uupdate, pBarArquivo, Nothing, Nothing, 0, "", "", "")
                             pBarGeral.PerformStep()
                             lvSistemasAdmin.Items(indexAssembly).SubItems(2).Text = "Atualizando módulo (" & Math.Round(CDbl(pBarGeral.Value / pBarGeral.Maximum * 100), 0) & "%)"
@@ -160,7 +160,7 @@ Partial Public Class frmPrincipal
                             mCount += 1
                         End If
                     Else
-                        If aUpdateClient(1) > GetFileVersion(systemPath & "\" & Uupdate) Then
+                        If New Version(aUpdateClient(1)) > New Version(GetFileVersion(systemPath & "\" & Uupdate)) Then
                             mCount += 1
                         End If
                     End If
@@ -192,7 +192,7 @@ Partial Public Class frmPrincipal
                             End If
                         End If
                     Else
-                        If aUpdateClient(1) > GetFileVersion(systemPath & "\" & Uupdate) Then
+                        If New Version(aUpdateClient(1)) > New Version(GetFileVersion(systemPath & "\" & Uupdate)) Then
                             resultDownload = modPrincipal.DownloadFile(modPrincipal.caminhoAutoUpdate & assembly & "/" & Replace(Uupdate, "\", "/"), My.Application.Info.DirectoryPath & "\UPDATE\" & assembly & "\" & Uupdate, pBarArquivo, Nothing, Nothing, 0, "", "", "")
                             pBarGeral.PerformStep()
                             lvSistemasCom.Items(indexAssembly).SubItems(2).Text = "Atualizando módulo (" & Math.Round(CDbl(pBarGeral.Value / pBarGeral.Maximum * 100), 0) & "%)"
@@ -256,9 +256,14 @@ Partial Public Class frmPrincipal
     End Function
 
     Private Function CaminhoDentroDaPasta(ByVal pastaBase As String, ByVal nomeArquivo As String) As Boolean
-        Dim baseCompleta As String = Path.GetFullPath(pastaBase).TrimEnd(Path.DirectorySeparatorChar, Path.AltDirectorySeparatorChar) & Path.DirectorySeparatorChar
-        Dim caminhoCompleto As String = Path.GetFullPath(Path.Combine(baseCompleta, nomeArquivo))
-        Return caminhoCompleto.StartsWith(baseCompleta, StringComparison.OrdinalIgnoreCase)
+        Try
+            If String.IsNullOrEmpty(nomeArquivo) Then Return False
+            Dim baseCompleta As String = Path.GetFullPath(pastaBase).TrimEnd(Path.DirectorySeparatorChar, Path.AltDirectorySeparatorChar) & Path.DirectorySeparatorChar
+            Dim caminhoCompleto As String = Path.GetFullPath(Path.Combine(baseCompleta, nomeArquivo))
+            Return caminhoCompleto.StartsWith(baseCompleta, StringComparison.OrdinalIgnoreCase)
+        Catch ex As Exception
+            Return False
+        End Try
     End Function
 
 End Class

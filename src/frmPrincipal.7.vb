@@ -46,7 +46,7 @@ Partial Public Class frmPrincipal
                                 qtdArquivos += 1
                             End If
                         Else
-                            If itens(1) > GetFileVersion(systemPath & "\" & arquivo) Then
+                            If New Version(itens(1)) > New Version(GetFileVersion(systemPath & "\" & arquivo)) Then
                                 qtdArquivos += 1
                             End If
                         End If
@@ -102,7 +102,7 @@ Partial Public Class frmPrincipal
 
                             End If
                         Else
-                            If itens(1) > GetFileVersion(systemPath & "\" & arquivo) Then
+                            If New Version(itens(1)) > New Version(GetFileVersion(systemPath & "\" & arquivo)) Then
                                 Dim sourcePath As String = caminhoAutoUpdate & assembly & "/" & Replace(arquivo, "\", "/")
                                 Dim destinationPath As String = My.Application.Info.DirectoryPath & "\UPDATE\" & assembly & "\" & arquivo
 
@@ -241,7 +241,7 @@ Partial Public Class frmPrincipal
                                 qtdArquivos += 1
                             End If
                         Else
-                            If itens(1) > GetFileVersion(systemPath & "\" & arquivo) Then
+                            If New Version(itens(1)) > New Version(GetFileVersion(systemPath & "\" & arquivo)) Then
                                 qtdArquivos += 1
                             End If
                         End If
@@ -297,7 +297,7 @@ Partial Public Class frmPrincipal
 
                             End If
                         Else
-                            If itens(1) > GetFileVersion(systemPath & "\" & arquivo) Then
+                            If New Version(itens(1)) > New Version(GetFileVersion(systemPath & "\" & arquivo)) Then
                                 Dim sourcePath As String = caminhoAutoUpdate & assembly & "/" & Replace(arquivo, "\", "/")
                                 Dim destinationPath As String = My.Application.Info.DirectoryPath & "\UPDATE\" & assembly & "\" & arquivo
 

@@ -5,7 +5,7 @@ Public Class frmSenhaUsuarios
         Dim rs As New ADODB.Recordset
         sql = "SELECT * "
         sql &= "FROM `" & mySqlDataBase & "`.`usuarios` "
-        If Consultar(sql, rs) = True Then
+        If Conectar(mySqlHostName, mySqlPort, mySqlDataBase, mySqlUserName, mySqlPassWord) AndAlso Consultar(sql, rs) = True Then
             Do While rs.EOF = False
                 With ListView1().Items
                     .Add(rs.Fields(0).Value)
@@ -26,5 +26,9 @@ Public Class frmSenhaUsuarios
         'Ajusta a largura da coluna
         ListView1().AutoResizeColumns(ColumnHeaderAutoResizeStyle.HeaderSize)
 
+    End Sub
+
+    Private Sub frmSenhaUsuarios_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+        Desconectar()
     End Sub
 End Class

@@ -35,9 +35,9 @@ Module modAutoUpdateDatabase
                                 Catch ex As Exception
 
                                 End Try
-                                lastDB = Counter
-                                SetConfig("sistema.launcher.versaoBancoDados", Counter, "Última atualização do banco de dados")
                             End If
+                            lastDB = Counter
+                            SetConfig("sistema.launcher.versaoBancoDados", Counter, "Última atualização do banco de dados")
                             reading_sql = False
                             sql = ""
                         ElseIf htmp = "/" And Trim(sql) <> "" Then

@@ -35,8 +35,12 @@ Module modMySQL
             dbCommand.ActiveConnection = dbConnection
             dbCommand.CommandType = ADODB.CommandTypeEnum.adCmdText
             dbCommand.CommandText = sql
-            dbCommand.Parameters.Clear()
-            dbCommand.Parameters.AddRange(parametros)
+            Do While dbCommand.Parameters.Count > 0
+                dbCommand.Parameters.Delete(0)
+            Loop
+            For Each parametro As Object In parametros
+                dbCommand.Parameters.Append(dbCommand.CreateParameter(Value:=parametro))
+            Next
             rs.LockType = ADODB.LockTypeEnum.adLockOptimistic
             rs.CursorType = ADODB.CursorTypeEnum.adOpenKeyset
             rs.CursorLocation = ADODB.CursorLocationEnum.adUseClientBatch
@@ -49,7 +53,10 @@ Module modMySQL
 
     Public Function Executar(ByVal sql As String, ByVal ParamArray parametros() As Object) As Boolean
         Try
-            dbConnection.Execute(sql, parametros)
+            Dim comando As New ADODB.Command
+            comando.ActiveConnection = dbConnection
+            comando.CommandText = sql
+            comando.Execute(, parametros)
             Executar = True
         Catch ex As Exception
             MsgBox(ex.Message)

@@ -6,6 +6,13 @@ Imports System.Reflection
 Public Module Apoio
 
     ''' <summary>
+    ''' Não faz nada: AtualizacaoTests roda este assembly com ExecuteAssembly para que Assembly.GetEntryAssembly,
+    ''' lido por frmPrincipal.CheckUpdate, responda no AppDomain dos testes como responde no programa.
+    ''' </summary>
+    Public Sub Main()
+    End Sub
+
+    ''' <summary>
     ''' Lê o mysql.cfg da pasta dos testes (escrito por .ci/ambiente.sh) e conecta, como o programa faz.
     ''' </summary>
     Public Sub Conectar()

@@ -13,6 +13,13 @@ Public Class AtualizacaoTests
     Private servidor As Process
     Private principal As frmPrincipal
 
+    ' CheckUpdate procura no servidor a pasta do entry assembly; no AppDomain dos testes ele passa a ser este.
+    Private Const NomePrograma As String = "Tests"
+
+    Shared Sub New()
+        AppDomain.CurrentDomain.ExecuteAssembly(GetType(AtualizacaoTests).Assembly.Location)
+    End Sub
+
     Public Sub New()
         Directory.CreateDirectory(raiz)
         Apoio.Conectar()
@@ -37,10 +44,11 @@ Public Class AtualizacaoTests
         If principal IsNot Nothing Then principal.Close()
         If Not servidor.HasExited Then servidor.Kill()
         Directory.Delete(raiz, True)
-        For Each pasta In {"UPDATE", "novo"}
+        For Each pasta In {"UPDATE", "novo", "gerar-teste"}
             If Directory.Exists(Path.Combine(PastaPrograma, pasta)) Then Directory.Delete(Path.Combine(PastaPrograma, pasta), True)
         Next
         File.Delete(Path.Combine(PastaPrograma, "atualizacao-teste.exe"))
+        File.Delete(Path.Combine(PastaPrograma, "update.dat"))
         Apoio.Conectar()
         Executar("DELETE FROM `sistemas` WHERE `id` IN (71, 72)")
         Executar("DELETE FROM `configuracao` WHERE `parametro` LIKE 'sistema.launcher.caminhoAutoUpdate' OR `parametro` LIKE 'sistema.launcher.proxy%'")
@@ -80,15 +88,10 @@ Public Class AtualizacaoTests
         Loop
     End Sub
 
-    ' O que CheckUpdate faz depois de ler o nome do entry assembly, que não existe no AppDomain do xunit
-    ' (lá CheckUpdate falha nessa linha); o TimerCheckUpdate da janela dá a resposta, como no programa.
-    Private Function VerificarAtualizacoes(inicial As Boolean, resposta As DialogResult) As List(Of String)
+    ' Ajuda > Verificar atualizações; o TimerCheckUpdate da janela dá a resposta.
+    Private Function VerificarAtualizacoes(resposta As DialogResult) As List(Of String)
         Return ResponderDialogos(Sub()
-                                     AutoUpdate.modPrincipal.strAssemblyName = "Launcher"
-                                     AutoUpdate.modPrincipal.strAtualizacaoDisponivel = ""
-                                     AutoUpdate.modPrincipal.bolVerificacaoInicial = inicial
-                                     AutoUpdate.modPrincipal.IniciaVerificacao("S", AutoUpdate.modPrincipal.TipoUpdate.Programa)
-                                     principal.TimerCheckUpdate.Enabled = True
+                                     principal.MenuAjudaVerificarAtualizacoes.PerformClick()
                                      Esperar(Function() Not principal.TimerCheckUpdate.Enabled)
                                  End Sub, resposta)
     End Function
@@ -100,13 +103,16 @@ Public Class AtualizacaoTests
         File.WriteAllText(Path.Combine(modulo, "a.txt"), "velho")
         File.SetLastWriteTimeUtc(Path.Combine(modulo, "a.txt"), #1/1/2020#)
         File.WriteAllText(Path.Combine(modulo, "c.txt"), "local")
-        Servir("atuteste/update.dat", "a.txt;0.0.0.0;2021-01-01 00:00:00" & vbCrLf & "sub\b.txt;0.0.0.0;2021-01-01 00:00:00" & vbCrLf & "c.txt;0.0.0.0;2021-01-01 00:00:00" & vbCrLf)
+        ' v.exe local tem a versão deste assembly, 1.9.0.0: 1.10.0.0 é mais nova. Uma linha sem nome é ignorada.
+        File.Copy(Path.Combine(PastaTestes, "Tests.exe"), Path.Combine(modulo, "v.exe"))
+        Servir("atuteste/update.dat", ";0.0.0.0;2021-01-01 00:00:00" & vbCrLf & "a.txt;0.0.0.0;2021-01-01 00:00:00" & vbCrLf & "sub\b.txt;0.0.0.0;2021-01-01 00:00:00" & vbCrLf & "c.txt;0.0.0.0;2021-01-01 00:00:00" & vbCrLf & "v.exe;1.10.0.0;2000-01-01 00:00:00" & vbCrLf)
+        Servir("atuteste/v.exe", "v")
         Servir("atuteste/a.txt", "novo")
         Servir("atuteste/sub/b.txt", "b")
         Servir("atuteste/c.txt", "servidor")
         Apoio.Conectar()
         Executar("DELETE FROM `sistemas` WHERE `id` IN (71, 72)")
-        Executar("INSERT INTO `sistemas` (`id`, `nome`, `descricao`, `caminho_exe`, `sessao`) VALUES (71, 'AtuTeste', 'Com update.dat', ?, 1), (72, 'AtuSem', 'Sem update.dat', '/nada/AtuSem.exe', 1)", Path.Combine(modulo, "AtuTeste.exe"))
+        Executar("INSERT INTO `sistemas` (`id`, `nome`, `descricao`, `caminho_exe`, `sessao`) VALUES (71, 'AtuTeste', 'Com update - Geral', ?, 1), (72, 'AtuSem', 'Sem update - Geral', '/nada/AtuSem.exe', 1)", Path.Combine(modulo, "AtuTeste.exe"))
         Desconectar()
         Entrar()
 
@@ -114,10 +120,10 @@ Public Class AtualizacaoTests
         ResponderDialogos(Sub() principal.btAtualizarLista.PerformClick())
 
         Dim pasta = Path.Combine(PastaPrograma, "UPDATE", "atuteste")
-        Assert.Equal({"a.txt", "sub/b.txt", "update.bat"}, Directory.GetFiles(pasta, "*", SearchOption.AllDirectories).Select(Function(f) f.Substring(pasta.Length + 1)).OrderBy(Function(f) f))
+        Assert.Equal({"a.txt", "sub/b.txt", "update.bat", "v.exe"}, Directory.GetFiles(pasta, "*", SearchOption.AllDirectories).Select(Function(f) f.Substring(pasta.Length + 1)).OrderBy(Function(f) f))
         Assert.Equal("novo", File.ReadAllText(Path.Combine(pasta, "a.txt")))
         Dim copias = File.ReadAllLines(Path.Combine(pasta, "update.bat")).Where(Function(l) l.StartsWith("COPY ")).ToList
-        Assert.Equal(2, copias.Count)
+        Assert.Equal(3, copias.Count)
         Assert.Contains(copias, Function(l) l.EndsWith("""" & Path.Combine(modulo, "sub", "b.txt") & """"))
         Dim sem = principal.lvSistemas.Items.Cast(Of ListViewItem).First(Function(i) i.Text = "AtuSem")
         Assert.Equal("Erro 404: update.dat", sem.SubItems(2).Text)
@@ -129,26 +135,25 @@ Public Class AtualizacaoTests
         ' Um arquivo do programa com versão 1.0.0.0: a data só vale quando a versão é 0.0.0.0.
         Dim local = Path.Combine(PastaPrograma, "atualizacao-teste.exe")
         File.Copy(Path.Combine(PastaTestes, "Launcher.exe"), local, True)
-        Servir("Launcher/update.dat", "atualizacao-teste.exe;0.9.0.0;2999-01-01 00:00:00" & vbCrLf)
-        Assert.Equal({"O sistema já está atualizado!"}, VerificarAtualizacoes(False, DialogResult.OK))
+        Servir(NomePrograma & "/update.dat", "atualizacao-teste.exe;0.9.0.0;2999-01-01 00:00:00" & vbCrLf)
+        Assert.Equal({"O sistema já está atualizado!"}, VerificarAtualizacoes(DialogResult.OK))
 
-        Servir("Launcher/update.dat", "atualizacao-teste.exe;1.0.0.10;2000-01-01 00:00:00" & vbCrLf)
-        Assert.Equal({"Existem atualizações disponíveis!" & vbCrLf & vbCrLf & "Deseja atualizar agora?"}, VerificarAtualizacoes(False, DialogResult.No))
+        Servir(NomePrograma & "/update.dat", "atualizacao-teste.exe;1.0.0.10;2000-01-01 00:00:00" & vbCrLf)
+        Assert.Equal({"Existem atualizações disponíveis!" & vbCrLf & vbCrLf & "Deseja atualizar agora?"}, VerificarAtualizacoes(DialogResult.No))
 
         servidor.Kill()
         servidor.WaitForExit()
-        Dim erro = VerificarAtualizacoes(False, DialogResult.OK).Single.Split({vbCrLf & vbCrLf}, StringSplitOptions.None)
+        Dim erro = VerificarAtualizacoes(DialogResult.OK).Single.Split({vbCrLf & vbCrLf}, StringSplitOptions.None)
         Assert.Equal("Ocorreu um erro ao verificar se existem atualizações disponíveis!", erro(0))
         Assert.NotEmpty(erro(1))
     End Sub
 
     <Fact>
     Public Sub AtualizacaoNoInicio_MostraAFaixa_QueBaixaOsArquivosNovosDoLauncher()
-        Dim nome = "Launcher"
+        Dim nome = NomePrograma
         Servir(nome & "/update.dat", "novo\leiame.txt;0.0.0.0;2000-01-01 00:00:00" & vbCrLf)
         Servir(nome & "/novo/leiame.txt", "leia")
         Entrar()
-        Assert.Empty(VerificarAtualizacoes(True, DialogResult.OK))
         Assert.True(principal.StatusStrip1.Visible)
 
         Dim textos = ResponderDialogos(Sub() principal.ToolStripStatusLabel1.PerformClick())
@@ -160,25 +165,25 @@ Public Class AtualizacaoTests
     End Sub
 
     <Fact>
-    Public Sub MontaUpdateDat_ListaOsArquivosComVersaoEDataUtc_QueCDateLeEmOutraCultura()
-        Dim pasta = Path.Combine(raiz, "programa")
-        Directory.CreateDirectory(Path.Combine(pasta, "sub"))
-        File.Copy(Path.Combine(PastaTestes, "Launcher.exe"), Path.Combine(pasta, "Launcher.exe"))
-        File.WriteAllText(Path.Combine(pasta, "sub", "x.txt"), "x")
-        File.SetLastWriteTimeUtc(Path.Combine(pasta, "sub", "x.txt"), New Date(2024, 3, 5, 14, 7, 9, 500))
-        File.WriteAllText(Path.Combine(pasta, "version.dat"), "")
-        File.WriteAllText(Path.Combine(pasta, "update.dat"), "")
+    Public Sub GerarUpdateDat_PeloMenu_ListaVersaoEDataUtc_SemOsArquivosDestaMaquina()
+        Dim pasta = Path.Combine(PastaPrograma, "gerar-teste")
+        Directory.CreateDirectory(pasta)
+        File.WriteAllText(Path.Combine(pasta, "x.txt"), "x")
+        File.SetLastWriteTimeUtc(Path.Combine(pasta, "x.txt"), New Date(2024, 3, 5, 14, 7, 9, 500))
+        Directory.CreateDirectory(Path.Combine(PastaPrograma, "UPDATE", "modulo"))
+        File.WriteAllText(Path.Combine(PastaPrograma, "UPDATE", "modulo", "update.bat"), "")
+        Entrar()
 
         Dim cultura = Threading.Thread.CurrentThread.CurrentCulture
         Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("en-US")
         Try
-            ResponderDialogos(Sub() AutoUpdate.modPrincipal.MontaUpdateDat("update.dat;version.dat", pasta))
-            Dim linhas = File.ReadAllLines(Path.Combine(pasta, "update.dat")).OrderBy(Function(l) l).ToArray
-            Assert.Equal(2, linhas.Length)
-            Assert.StartsWith("Launcher.exe;1.0.0.0;", linhas(0))
-            Assert.StartsWith("sub\x.txt;0.0.0.0;", linhas(1))
+            ResponderDialogos(Sub() principal.GerarupdatedatToolStripMenuItem.PerformClick())
+            Dim linhas = File.ReadAllLines(Path.Combine(PastaPrograma, "update.dat"))
+            Assert.Contains(linhas, Function(l) l.StartsWith("Launcher.exe;1.0.0.0;"))
+            Assert.DoesNotContain(linhas, Function(l) l.StartsWith("mysql.cfg;") OrElse l.StartsWith("UPDATE\") OrElse l.StartsWith("update.dat;"))
+            Dim x = linhas.Single(Function(l) l.StartsWith("gerar-teste\x.txt;0.0.0.0;"))
             Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("pt-BR")
-            Assert.Equal(New Date(2024, 3, 5, 14, 7, 9), CDate(linhas(1).Split(";"c)(2)))
+            Assert.Equal(New Date(2024, 3, 5, 14, 7, 9), CDate(x.Split(";"c)(2)))
         Finally
             Threading.Thread.CurrentThread.CurrentCulture = cultura
         End Try

@@ -172,7 +172,7 @@ Public Class CadastrosTests
 
     <Fact>
     Public Sub Senhas_ListaUsuariosComSenhaDecifrada()
-        Apoio.Conectar()
+        CarregarConfiguracaoMySql()
         Dim frm As New frmSenhaUsuarios
         Try
             frm.Show()
@@ -180,7 +180,6 @@ Public Class CadastrosTests
             Assert.Equal("admin", admin.SubItems(3).Text)
         Finally
             frm.Close()
-            Desconectar()
         End Try
     End Sub
 

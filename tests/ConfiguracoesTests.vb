@@ -4,6 +4,7 @@ Imports System.Reflection
 Public Class ConfiguracoesTests
 
     Private Const nome As String = "teste_parametro_job17"
+    Private Const outro As String = "teste_parametro_outro"
 
     ' Os eventos protegidos (OnDoubleClick, OnKeyDown) passam pelo Handles do formulário como o usuário.
     Private Shared Sub Evento(controle As Control, metodo As String, args As EventArgs)
@@ -36,11 +37,13 @@ Public Class ConfiguracoesTests
 
     <Fact>
     Public Sub Parametros_ListarFiltrarAdicionarEditarRemover()
-        modPrincipal.CarregarConfiguracaoMySql()
+        Apoio.Conectar()
+        modMySQL.Executar("REPLACE INTO `configuracao` (`parametro`, `valor`) VALUES (?, '0')", outro)
+        modMySQL.Desconectar()
         Dim frm As New frmConfiguracoes
         frm.Show()
         Try
-            Assert.True(frm.lvParametros.Items.Count > 1)
+            Assert.Equal("0", Valor(frm, outro))
 
             ' Adicionar: instância nova, não modal.
             frm.btAdicionar.PerformClick()
@@ -54,7 +57,7 @@ Public Class ConfiguracoesTests
             Esperar(1500)
             Assert.Equal(1, frm.lvParametros.Items.Count)
             frm.btLimpar.PerformClick()
-            Assert.True(frm.lvParametros.Items.Count > 1)
+            Assert.Equal("0", Valor(frm, outro))
 
             ' Duplo clique: instância nova em ShowDialog, respondida quando abre.
             Selecionar(frm, nome)
@@ -95,7 +98,7 @@ Public Class ConfiguracoesTests
         Finally
             frm.Close()
             Apoio.Conectar()
-            modMySQL.Executar("DELETE FROM `configuracao` WHERE `parametro` LIKE ?", nome & "%")
+            modMySQL.Executar("DELETE FROM `configuracao` WHERE `parametro` LIKE ? OR `parametro` = ?", nome & "%", outro)
             modMySQL.Desconectar()
         End Try
     End Sub

@@ -55,7 +55,9 @@ Public Class PrincipalTests
         Preparar("DELETE FROM `configuracao` WHERE `parametro` = 'sistema.launcher.versaoBancoDados'",
                  "DROP TABLE IF EXISTS `teste_db_update`", "UPDATE `usuarios` SET `ultimo_acesso` = NULL WHERE `login` = 'admin'")
         Dim arquivo = Path.Combine(PastaPrograma, "db_update.txt")
-        File.WriteAllLines(arquivo, {"--- BEG # 0001", "CREATE TABLE `teste_db_update` (`id` INT)", "/", "INSERT INTO `teste_db_update` VALUES (7)", "--- END"})
+        ' Um bloco que termina em "/" também fica registrado, e não roda de novo no próximo login.
+        File.WriteAllLines(arquivo, {"--- BEG # 0001", "CREATE TABLE `teste_db_update` (`id` INT)", "/", "INSERT INTO `teste_db_update` VALUES (7)", "--- END",
+                                     "--- BEG # 0002", "INSERT INTO `teste_db_update` VALUES (8)", "/", "--- END"})
         Try
             Dim mensagens As New List(Of String)
             Assert.Null(Entrar("admin", "errada", mensagens))
@@ -68,8 +70,8 @@ Public Class PrincipalTests
         Finally
             File.Delete(arquivo)
         End Try
-        Assert.Equal(7, CInt(Valor("SELECT `id` FROM `teste_db_update`")))
-        Assert.Equal("1", Valor("SELECT `valor` FROM `configuracao` WHERE `parametro` = 'sistema.launcher.versaoBancoDados'"))
+        Assert.Equal(15, CInt(Valor("SELECT SUM(`id`) FROM `teste_db_update`")))
+        Assert.Equal("2", Valor("SELECT `valor` FROM `configuracao` WHERE `parametro` = 'sistema.launcher.versaoBancoDados'"))
         Assert.True(CInt(Valor("SELECT TIMESTAMPDIFF(SECOND, `ultimo_acesso`, NOW()) FROM `usuarios` WHERE `login` = 'admin'")) < 60)
     End Sub
 
@@ -182,19 +184,26 @@ Public Class PrincipalTests
     <Fact>
     Public Sub Sair_EncerraOPrograma()
         Preparar("DELETE FROM `configuracao` WHERE `parametro` LIKE 'sistema.launcher.mainWindow%'")
+        ' As janelas fechadas pelos testes anteriores só saem da tela quando este processo trata as suas mensagens.
+        Application.DoEvents()
         Dim programa = Process.Start(New ProcessStartInfo("mono", "Launcher.exe") With {.WorkingDirectory = PastaPrograma, .UseShellExecute = False})
         Try
-            Dim xdotool = Sub(argumentos As String)
-                              Dim p = Process.Start(New ProcessStartInfo("xdotool", argumentos) With {.UseShellExecute = False, .RedirectStandardOutput = True})
-                              p.WaitForExit()
-                          End Sub
-            xdotool("search --sync --name ""Launcher - Login"" windowfocus --sync sleep 2 type --delay 100 admin")
-            xdotool("key --delay 100 Tab a d m i n Return")
+            ' Cada chamada do xdotool tem seu limite: uma janela que não aparece falha o teste em vez de pará-lo.
+            ' As janelas são procuradas só no processo iniciado.
+            Dim xdotool = Function(argumentos As String) As Boolean
+                              Dim p = Process.Start(New ProcessStartInfo("xdotool", argumentos) With {.UseShellExecute = False})
+                              If p.WaitForExit(30000) Then Return p.ExitCode = 0
+                              p.Kill()
+                              Return False
+                          End Function
+            Assert.True(xdotool("search --sync --onlyvisible --pid " & programa.Id & " --name ""Launcher - Login"" windowfocus --sync sleep 2 type --delay 100 admin"), "login")
+            Assert.True(xdotool("key --delay 100 Tab a d m i n Return"), "senha")
             For tentativa = 1 To 3
-                xdotool("search --sync --name ""^DDSystem"" windowfocus --sync sleep 2 mousemove --window %1 55 14 click 1 sleep 1 mousemove --window %1 63 88 click 1")
+                xdotool("search --sync --onlyvisible --pid " & programa.Id & " --name ""^DDSystem"" sleep 2 mousemove --window %1 55 14 click 1 sleep 1 mousemove --window %1 63 88 click 1")
                 If programa.WaitForExit(5000) Then Exit For
             Next
-            Assert.True(programa.HasExited)
+            Assert.True(programa.WaitForExit(10000), "o programa não terminou")
+            Assert.Equal(0, programa.ExitCode)
         Finally
             If Not programa.HasExited Then programa.Kill()
         End Try

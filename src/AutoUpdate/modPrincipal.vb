@@ -86,15 +86,16 @@ Namespace Global.AutoUpdate
 
         ''' <summary>
         ''' Grava o update.dat da pasta (a do programa quando vazia), com os arquivos abaixo dela
-        ''' menos os nomes de arquivosIgnorados ("a;b"). A data vai em formato ISO, que CDate lê em qualquer cultura.
+        ''' menos os nomes de arquivosIgnorados ("a;b"), o mysql.cfg e a pasta UPDATE, que são desta máquina.
+        ''' A data vai em formato ISO, que CDate lê em qualquer cultura.
         ''' </summary>
         Public Sub MontaUpdateDat(ByVal arquivosIgnorados As String, ByVal pasta As String)
             Try
                 If pasta = "" Then pasta = Launcher.My.Application.Info.DirectoryPath
-                Dim ignorados() As String = arquivosIgnorados.ToLower.Split(";"c)
+                Dim ignorados() As String = (arquivosIgnorados & ";mysql.cfg").ToLower.Split(";"c)
                 Dim linhas As New List(Of String)
                 For Each arquivo As String In Directory.GetFiles(pasta, "*", SearchOption.AllDirectories)
-                    If ignorados.Contains(Path.GetFileName(arquivo).ToLower) Then Continue For
+                    If ignorados.Contains(Path.GetFileName(arquivo).ToLower) OrElse arquivo.StartsWith(Path.Combine(pasta, "UPDATE") & Path.DirectorySeparatorChar, StringComparison.OrdinalIgnoreCase) Then Continue For
                     Dim versao As FileVersionInfo = FileVersionInfo.GetVersionInfo(arquivo)
                     linhas.Add(arquivo.Substring(pasta.Length + 1).Replace("/", "\") & ";" &
                                versao.FileMajorPart & "." & versao.FileMinorPart & "." & versao.FileBuildPart & "." & versao.FilePrivatePart & ";" &

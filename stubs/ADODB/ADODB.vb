@@ -32,22 +32,16 @@ Namespace ADODB
         adTypeBinary = 1
     End Enum
 
+    ' The types the program asks a Field for; any other column answers adEmpty.
     Public Enum DataTypeEnum
-        adSmallInt = 2
-        adInteger = 3
-        adSingle = 4
+        adEmpty = 0
         adDouble = 5
         adDate = 7
-        adBoolean = 11
-        adVariant = 12
-        adUnsignedTinyInt = 17
-        adBigInt = 20
-        adNumeric = 131
         adDBDate = 133
-        adDBTime = 134
-        adDBTimeStamp = 135
-        adVarWChar = 202
-        adLongVarBinary = 205
+    End Enum
+
+    Public Enum ParameterDirectionEnum
+        adParamInput = 1
     End Enum
 
     Public Class Connection
@@ -68,10 +62,6 @@ Namespace ADODB
             conexao.Close()
         End Sub
 
-        Public Sub Execute(ByVal textoSql As String, ByVal ParamArray parametros() As Object)
-            CriarComando(textoSql, parametros).ExecuteNonQuery()
-        End Sub
-
         ' Each value binds, in order, to a ? of the SQL.
         Friend Function CriarComando(ByVal textoSql As String, ByVal parametros As IEnumerable(Of Object)) As OdbcCommand
             Dim comando As New OdbcCommand(textoSql, conexao)
@@ -86,7 +76,46 @@ Namespace ADODB
         Public Property ActiveConnection As Connection
         Public Property CommandType As CommandTypeEnum
         Public Property CommandText As String
-        Public ReadOnly Property Parameters As New List(Of Object)
+        Public ReadOnly Property Parameters As New Parameters
+
+        Public Function CreateParameter(Optional ByVal Name As String = "", Optional ByVal Type As DataTypeEnum = DataTypeEnum.adEmpty,
+                                        Optional ByVal Direction As ParameterDirectionEnum = ParameterDirectionEnum.adParamInput,
+                                        Optional ByVal Size As Integer = 0, Optional ByVal Value As Object = Nothing) As Parameter
+            Return New Parameter With {.Value = Value}
+        End Function
+
+        ' Runs a statement that returns no rows. The values of Parameters, when given, take the place of
+        ' the Parameters collection, as in ADO.
+        Public Sub Execute(Optional ByRef RecordsAffected As Object = Nothing, Optional ByRef Parameters As Object = Nothing, Optional ByVal Options As Integer = -1)
+            Dim valores As IEnumerable(Of Object) = If(Parameters, Me.Parameters.Valores)
+            RecordsAffected = ActiveConnection.CriarComando(CommandText, valores).ExecuteNonQuery()
+        End Sub
+    End Class
+
+    Public Class Parameters
+        Private ReadOnly lista As New List(Of Parameter)
+
+        Public Sub Append(ByVal objeto As Parameter)
+            lista.Add(objeto)
+        End Sub
+
+        Public Sub Delete(ByVal indice As Object)
+            lista.RemoveAt(indice)
+        End Sub
+
+        Public ReadOnly Property Count As Integer
+            Get
+                Return lista.Count
+            End Get
+        End Property
+
+        Friend Function Valores() As IEnumerable(Of Object)
+            Return lista.Select(Function(parametro) parametro.Value)
+        End Function
+    End Class
+
+    Public Class Parameter
+        Public Property Value As Object
     End Class
 
     Public Class Recordset
@@ -100,22 +129,14 @@ Namespace ADODB
         Private posicao As Integer
         Private alteracoes As New Dictionary(Of Integer, Object)
 
-        Private Shared ReadOnly tiposAdo As New Dictionary(Of Type, DataTypeEnum) From {
-            {GetType(Boolean), DataTypeEnum.adBoolean}, {GetType(Byte), DataTypeEnum.adUnsignedTinyInt},
-            {GetType(Short), DataTypeEnum.adSmallInt}, {GetType(Integer), DataTypeEnum.adInteger},
-            {GetType(Long), DataTypeEnum.adBigInt}, {GetType(Single), DataTypeEnum.adSingle},
-            {GetType(Double), DataTypeEnum.adDouble}, {GetType(Decimal), DataTypeEnum.adNumeric},
-            {GetType(String), DataTypeEnum.adVarWChar}, {GetType(Byte()), DataTypeEnum.adLongVarBinary},
-            {GetType(TimeSpan), DataTypeEnum.adDBTime}, {GetType(DateTime), DataTypeEnum.adDBTimeStamp}}
-
         Public Sub Open(ByVal comando As Command)
             conexao = comando.ActiveConnection
             textoSql = comando.CommandText
-            Using leitor = conexao.CriarComando(textoSql, comando.Parameters).ExecuteReader()
+            Using leitor = conexao.CriarComando(textoSql, comando.Parameters.Valores).ExecuteReader()
                 campos = New Fields
                 For i As Integer = 0 To leitor.FieldCount - 1
-                    Dim tipo As DataTypeEnum = DataTypeEnum.adVariant
-                    tiposAdo.TryGetValue(leitor.GetFieldType(i), tipo)
+                    Dim tipo As DataTypeEnum = DataTypeEnum.adEmpty
+                    If leitor.GetFieldType(i) Is GetType(Double) Then tipo = DataTypeEnum.adDouble
                     If leitor.GetDataTypeName(i) = "date" Then tipo = DataTypeEnum.adDBDate
                     campos.Add(New Field(Me, i, leitor.GetName(i), tipo))
                 Next
@@ -197,7 +218,7 @@ Namespace ADODB
             Dim colunas = alteracoes.Keys.Select(Function(i) "`" & campos(i).Name & "` = ?")
             Dim valores = alteracoes.Values.ToList()
             valores.Add(linhas(posicao)(0))
-            conexao.Execute("UPDATE " & tabela & " SET " & String.Join(", ", colunas) & " WHERE `" & campos(0).Name & "` = ?", valores.ToArray())
+            conexao.CriarComando("UPDATE " & tabela & " SET " & String.Join(", ", colunas) & " WHERE `" & campos(0).Name & "` = ?", valores).ExecuteNonQuery()
             For Each alteracao In alteracoes
                 linhas(posicao)(alteracao.Key) = alteracao.Value
             Next
