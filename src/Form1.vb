@@ -123,6 +123,7 @@ Partial Public Class frmPrincipal
             End If
 
             lvSistemasContabil.Items(indexAssembly).SubItems(2).Text = "Atualizado"
+            Return True
 
         Catch ex As Exception
             MessageBox.Show("Ocorreu o Erro: " & Err.Description & " - Rotina: ExecutarAtualizacao_Contabil", "Aviso de Erro", MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -195,6 +196,7 @@ Partial Public Class frmPrincipal
                     Dim stream As New MemoryStream(contanter)
                     PictureBox2.Image = Image.FromStream(stream)
                 End If
+                objRS.Close()
             End If
 
             objRS = Nothing

@@ -72,7 +72,7 @@ Partial Class frmCadastroPermissoes
         '
         'btSalvarPermissoes
         '
-        Me.btSalvarPermissoes.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.btSalvarPermissoes.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.btSalvarPermissoes.Font = New System.Drawing.Font("Segoe UI", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.btSalvarPermissoes.Image = CType(resources.GetObject("btSalvarPermissoes.Image"), System.Drawing.Image)
         Me.btSalvarPermissoes.Location = New System.Drawing.Point(418, 397)

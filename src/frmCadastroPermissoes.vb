@@ -3,6 +3,7 @@ Public Class frmCadastroPermissoes
     'VARIAVEIS DE QUANTIDADE DE CHILDNODES
     Dim contTag As Integer = 1
     Private id_perfil As Integer = 0
+    Private erroGravacao As Boolean = False
 
     Public Sub LocalizarPerfil(ByVal pIdPerfil As Integer)
         Dim Sql As String = ""
@@ -75,7 +76,7 @@ Public Class frmCadastroPermissoes
             Sql &= "WHERE `id_permissao` = " & txtIdPerfilPrincipal.Text & " "
         End If
         If Executar(Sql) = True Then
-            If txtIdPerfil.Text = "" Then
+            If txtIdPerfilPrincipal.Text = "" Then
                 txtIdPerfil.Text = GetLastInsertID("`" & mySqlDataBase & "`.`permissao_menu`")
                 txtIdPerfilPrincipal.Text = txtIdPerfil.Text
             End If
@@ -196,7 +197,7 @@ Public Class frmCadastroPermissoes
         Sql &= "`text` = '" & SetStringMySql(my_text) & "', "
         Sql &= "`parent_id` = " & my_parent & ", "
         Sql &= "`habilitado` = " & my_checked & " "
-        Executar(Sql)
+        If Not Executar(Sql) Then erroGravacao = True
 
     End Sub
 
@@ -285,7 +286,7 @@ Public Class frmCadastroPermissoes
         Dim intModule As Integer = 0
         Dim intPerfil As Integer = 0
 
-        If txtIdPerfil.Text <> "" And cbSistemas.SelectedIndex > -1 Then
+        If txtIdPerfilPrincipal.Text <> "" And cbSistemas.SelectedIndex > -1 Then
             '--------------------------------------------------------------------------------------------------------------
             chkExpandirTudo.Checked = False
             chkSelecionarTodos.Checked = False
@@ -301,7 +302,7 @@ Public Class frmCadastroPermissoes
     Private Sub txtIdPerfil_KeyDown(sender As Object, e As KeyEventArgs) Handles txtIdPerfil.KeyDown
         If txtIdPerfil.Text <> "" And e.KeyCode = Keys.Enter Then
             e.SuppressKeyPress = True
-            LocalizarPerfil(txtIdPerfil.Text)
+            LocalizarPerfil(Val(txtIdPerfil.Text))
         End If
     End Sub
 
@@ -315,10 +316,14 @@ Public Class frmCadastroPermissoes
             Sql &= "FROM `" & mySqlDataBase & "`.`permissao_menu_det` "
             Sql &= "WHERE `id_permissao` = " & txtIdPerfilPrincipal.Text & " "
             Sql &= "AND id_sistema = " & Strings.Left(cbSistemas.SelectedItem, 2) & " "
-            Executar(Sql)
+            erroGravacao = Not Executar(Sql)
             SaveTree(tvPermissoes.Nodes)
             Form.Close()
-            ShowCenteredMessageBox.ShowMsgBox(Me, "Perfil gravado com sucesso!", nomeSistema, MessageBoxButtons.OK, MessageBoxIcon.Information)
+            If erroGravacao Then
+                ShowCenteredMessageBox.ShowMsgBox(Me, "Erro ao gravar o perfil!", nomeSistema, MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Else
+                ShowCenteredMessageBox.ShowMsgBox(Me, "Perfil gravado com sucesso!", nomeSistema, MessageBoxButtons.OK, MessageBoxIcon.Information)
+            End If
         End If
     End Sub
 
@@ -334,10 +339,13 @@ Public Class frmCadastroPermissoes
                 If ShowCenteredMessageBox.ShowMsgBox(Me, "Tem certeza de que deseja excluir o perfil de acesso selecionado?" & vbNewLine & vbNewLine & _
                                    "Esta operação não possui retorno e removerá o acesso de todos os usuários vinculados a este perfil.", nomeSistema, _
                                    MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.Yes Then
-                    Executar("DELETE FROM `permissao_menu` WHERE `id_permissao` = " & txtIdPerfilPrincipal.Text & " ")
-                    Executar("DELETE FROM `permissao_menu_det` WHERE `id_permissao` = " & txtIdPerfilPrincipal.Text & " ")
-                    ShowCenteredMessageBox.ShowMsgBox(Me, "Perfil excluído com sucesso!", nomeSistema, MessageBoxButtons.OK, MessageBoxIcon.Information)
-                    LimpaForm()
+                    If Executar("DELETE FROM `permissao_menu` WHERE `id_permissao` = " & txtIdPerfilPrincipal.Text & " ") And _
+                    Executar("DELETE FROM `permissao_menu_det` WHERE `id_permissao` = " & txtIdPerfilPrincipal.Text & " ") Then
+                        ShowCenteredMessageBox.ShowMsgBox(Me, "Perfil excluído com sucesso!", nomeSistema, MessageBoxButtons.OK, MessageBoxIcon.Information)
+                        LimpaForm()
+                    Else
+                        ShowCenteredMessageBox.ShowMsgBox(Me, "Erro ao excluir o perfil!", nomeSistema, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                    End If
                 End If
             Else
                 ShowCenteredMessageBox.ShowMsgBox(Me, "Você não tem permissão para fazer alterações nos perfil de acesso!", nomeSistema, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)

@@ -129,11 +129,11 @@ Public Class frmCadastroSistemas
         If Executar(Sql) Then
             If txtId.Text = "" Then
                 ' Localiza o último código inserido e exibe-o no campo ID
-                Sql = "SELECT MAX(`id`) AS `novoId` "
+                Sql = "SELECT LAST_INSERT_ID() AS `novoId` "
                 Sql += "FROM `" & mySqlDataBase & "`.`sistemas` "
                 If Consultar(Sql, rsConsulta) Then
-                    ' Takes the highest id in the table as the new record's code. This must run
-                    ' before gravarImagem, which does nothing while txtId is empty.
+                    ' Takes the id this connection has just inserted as the new record's code. This
+                    ' must run before gravarImagem, which does nothing while txtId is empty.
                     txtId.Text = rsConsulta.Fields("novoId").Value
                 End If
                 rsConsulta = Nothing
@@ -173,6 +173,7 @@ Public Class frmCadastroSistemas
                 streamBinaria.Open()
                 streamBinaria.LoadFromFile(localArquivo)
                 rsConsulta.Fields("icone").Value = streamBinaria.Read
+                streamBinaria.Close()
                 Try
                     ' An error here is only shown. The temp file is still deleted and the function
                     ' still returns True.

@@ -122,11 +122,11 @@ Public Class frmCadastroUsuarios
             mySql = mySql & "`senha` = '" & EscaparSql(Crypt(txtSenha.Text)) & "', "
             mySql = mySql & "`perfil_menu` = " & Strings.Left(cbPerfilMenus.Text, 2) & ", "
             mySql = mySql & "`administrador` = " & chkAdmin.Checked & " "
-            Executar(mySql)
+            If Not Executar(mySql) Then Exit Sub
 
             ' Obtendo o ultimo valor gerado (Id)
             Dim rsLastId As ADODB.Recordset = New ADODB.Recordset
-            mySql = "SELECT MAX(`id`) AS `ultimoId` "
+            mySql = "SELECT LAST_INSERT_ID() AS `ultimoId` "
             mySql = mySql & "FROM `" & mySqlDataBase & "`.`usuarios` "
             Consultar(mySql, rsLastId)
             If rsLastId.RecordCount > 0 Then
@@ -135,6 +135,11 @@ Public Class frmCadastroUsuarios
             rsLastId = Nothing
             rs = Nothing
         Else
+            'Somente o administrador altera outro usuário
+            If usuario.tipoAcesso <> TipoAcesso.Administrador And Val(txtCodigoUsuario.Text) <> usuario.id Then
+                ShowCenteredMessageBox.ShowMsgBox(Me, "Você não tem permissão para alterar este usuário!", nomeSistema, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                Exit Sub
+            End If
             'Atualizando os dados do usuario
             mySql = "UPDATE `" & mySqlDataBase & "`.`usuarios` SET "
             mySql &= "`nome` = '" & EscaparSql(txtNomeCompleto.Text) & "', "
@@ -151,6 +156,10 @@ Public Class frmCadastroUsuarios
     Private Sub ExcluirUsuario()
         Dim mySql As String = ""
         If txtCodigoUsuario.Text <> "" Then
+            If usuario.tipoAcesso <> TipoAcesso.Administrador And Val(txtCodigoUsuario.Text) <> usuario.id Then
+                ShowCenteredMessageBox.ShowMsgBox(Me, "Você não tem permissão para excluir este usuário!", nomeSistema, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                Exit Sub
+            End If
             If MsgBox("Tem certeza de que deseja excluir o usuário `" & txtLogin.Text & "`?", MsgBoxStyle.Question + MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
                 mySql = "DELETE "
                 mySql = mySql & "FROM `" & mySqlDataBase & "`.`usuarios` "
@@ -422,12 +431,6 @@ Public Class frmCadastroUsuarios
         Dim mySql As String = ""
         Dim rs As New ADODB.Recordset
         Dim empresas As String = ""
-        For searchLoop As Integer = 0 To lvAcessos.Items.Count - 1
-            If Strings.Left(lvAcessos.Items.Item(searchLoop).SubItems(1).Text, 4) = Strings.Left(cmbSistemas.SelectedItem, 4) Then
-                lvAcessos.Items.Item(searchLoop).Remove()
-                Exit For
-            End If
-        Next
 
         mySql = "SELECT * "
         mySql = mySql & " from `" & mySqlDataBase & "`.usuarios_empresas, `" & mySqlDataBase & "`.permissao_menu"
@@ -460,6 +463,13 @@ Public Class frmCadastroUsuarios
                 addingAccess = False
                 Exit Sub
             Else
+                'O acesso já listado para o sistema só sai depois de passar pelas verificações
+                For searchLoop As Integer = 0 To lvAcessos.Items.Count - 1
+                    If Strings.Left(lvAcessos.Items.Item(searchLoop).SubItems(1).Text, 4) = Strings.Left(cmbSistemas.SelectedItem, 4) Then
+                        lvAcessos.Items.Item(searchLoop).Remove()
+                        Exit For
+                    End If
+                Next
                 lv_acessos = lvAcessos.Items.Add(Strings.Left(cmbSistemas.Text, 2))
                 lv_acessos.SubItems.Add(cmbSistemas.Text)
                 lv_acessos.SubItems.Add(cbPerfilMenus.Text)
@@ -542,11 +552,11 @@ Public Class frmCadastroUsuarios
         mySql = mySql & " WHERE `usuarios_empresas`.`id_usuario` = " & txtCodigoUsuario.Text
         mySql = mySql & " and `usuarios_empresas`.`id_sistema` = `sistemas`.`id`"
         mySql = mySql & " and `usuarios_empresas`.`id_permissao` = `permissao_menu`.`id_permissao`"
-        mySql = mySql & " ORDER BY `usuarios_empresas`.`id_usuario` "
+        mySql = mySql & " ORDER BY `usuarios_empresas`.`id_usuario`, `usuarios_empresas`.`id_sistema` "
 
+        lvAcessos.Items.Clear()
         If Consultar(mySql, rs) Then
             If rs.RecordCount > 0 Then
-                lvAcessos.Items.Clear()
 
                 While executarDML = True
 

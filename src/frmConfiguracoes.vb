@@ -79,6 +79,7 @@ Public Class frmConfiguracoes
             End If
         End With
 
+        rs.Close()
         rs = Nothing
     End Sub
 

@@ -53,7 +53,7 @@ Public Class frmExportacaoTabelaExcel
         End If
     End Sub
     Private Sub cmbBD_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbBD.SelectedIndexChanged
-        If Me.cmbBD.SelectedIndex > 0 Then
+        If Me.cmbBD.SelectedIndex > -1 Then
             CarregarTabela()
         End If
     End Sub
@@ -124,12 +124,12 @@ Public Class frmExportacaoTabelaExcel
                 End If
             End If
             rst = Nothing
+            excelFile.SaveXls(Me.txtNmArquivo.Text)
+
+            MsgBox("Arquivo gerado com sucesso!", MsgBoxStyle.Information, "Fim da exportação!")
         Catch ex As Exception
-
+            MessageBox.Show("Ocorreu o Erro: " & Err.Description & " - Rotina: btImportar_Click", "Aviso de Erro", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
-        excelFile.SaveXls(Me.txtNmArquivo.Text)
-
-        MsgBox("Arquivo gerado com sucesso!", MsgBoxStyle.Information, "Fim da exportação!")
         Me.Enabled = True
         frmAguarde.Close()
     End Sub

@@ -99,16 +99,20 @@ Public Class frmGerarSqlExcel
                 Rst.Close()
 
 
+            Else
+                ' A query that fails writes no file.
+                MsgBox("Ocorreu um erro ao executar o SQL!", MsgBoxStyle.Exclamation)
+                Exit Try
             End If
 
             Rst = Nothing
 
-            ' Also runs when Consultar returns False, saving a workbook with only the empty sheet.
             Workbook.SaveXls(nomeArquivo)
             MsgBox("Arquivo " & nomeArquivo & " gerado com sucesso.", MsgBoxStyle.Information)
 
 
         Catch ex As Exception
+            If Rst IsNot Nothing Then Rst.Close()
             MsgBox("Arquivo " & nomeArquivo & " problema no arquivo.", MsgBoxStyle.Information)
         End Try
 

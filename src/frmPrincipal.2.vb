@@ -93,6 +93,7 @@ Partial Public Class frmPrincipal
     End Sub
 
     Private Sub MenuCadastrosSair_Click(sender As Object, e As EventArgs) Handles MenuCadastrosSair.Click
+        Me.Close()
         End
     End Sub
 
@@ -227,6 +228,7 @@ Partial Public Class frmPrincipal
             SetConfig("sistema.launcher.mainWindowWidth", CStr(Width), "")
             SetConfig("sistema.launcher.mainWindowHeight", CStr(Height), "")
             SetConfig("sistema.launcher.lvSistemasView", CStr(lvSistemas.View), "")
+            Desconectar()
         End If
     End Sub
 

@@ -151,6 +151,7 @@ Partial Public Class frmPrincipal
             '
             lvSistemas.Items(indexAssembly).SubItems(2).Text = "Atualizado"
             '
+            Return True
         Catch ex As Exception
             MessageBox.Show("Ocorreu o Erro: " & Err.Description & " - " & "Rotina: ExecutarAtualizacao", "Aviso de Erro", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
@@ -398,7 +399,7 @@ Partial Public Class frmPrincipal
                 sSQL += "FROM sistemas, usuarios_empresas "
                 sSQL += "WHERE sistemas.id = usuarios_empresas.id_sistema "
                 sSQL += "AND usuarios_empresas.id_usuario = " & usuario.id & " AND sessao = 1 "
-                sSQL += "GROUP BY sistemas.nome, sistemas.caminho_exe, sistemas.prefixo_tabelas, sistemas.icone "
+                sSQL += "GROUP BY sistemas.nome, sistemas.descricao, sistemas.caminho_exe, sistemas.prefixo_tabelas, sistemas.icone "
                 sSQL += "ORDER BY sistemas.nome "
             End If
             '
@@ -433,7 +434,7 @@ Partial Public Class frmPrincipal
                         '
                         lvSistemas.Items.AddRange(New ListViewItem() {New ListViewItem(New String() {rsConsulta.Fields("nome").Value.ToString, _
                                                                                                      rsConsulta.Fields("descricao").Value.ToString & (New String(" "c, 100)) & "-" & modulo, _
-                                                                                                     IIf(strBusca = 1, "Verificando atualizações...", "Pronto"), _
+                                                                                                     IIf(strBusca > 0, "Verificando atualizações...", "Pronto"), _
                                                                                                      rsConsulta.Fields("caminho_exe").Value.ToString}, rsConsulta.Fields("nome").Value.ToString)})
                         '
                         lvSistemas.Items(lvSistemas.Items.Count - 1).SubItems(1).ForeColor = Color.Gray
@@ -441,6 +442,7 @@ Partial Public Class frmPrincipal
                         rsConsulta.MoveNext()
                     Loop
                 End If
+                rsConsulta.Close()
             End If
             rsConsulta = Nothing
 

@@ -36,7 +36,7 @@ Partial Public Class frmPrincipal
                 SQL &= "FROM sistemas, usuarios_empresas "
                 SQL &= "WHERE sistemas.id = usuarios_empresas.id_sistema "
                 SQL &= "AND usuarios_empresas.id_usuario = " & usuario.id & " AND sessao = 2 "
-                SQL &= "GROUP BY sistemas.nome, sistemas.caminho_exe, sistemas.prefixo_tabelas, sistemas.icone "
+                SQL &= "GROUP BY sistemas.nome, sistemas.descricao, sistemas.caminho_exe, sistemas.prefixo_tabelas, sistemas.icone "
                 SQL &= "ORDER BY sistemas.nome "
             End If
 
@@ -66,7 +66,7 @@ Partial Public Class frmPrincipal
                            New System.Windows.Forms.ListViewItem(New String() {
                                rs("nome").Value.ToString,
                                rs("descricao").Value.ToString,
-                               IIf(count = 1, "Verificando atualizações...", "Pronto"),
+                               IIf(count > 0, "Verificando atualizações...", "Pronto"),
                                rs("caminho_exe").Value.ToString
                                }, rs("nome").Value.ToString)
                         })
@@ -76,6 +76,7 @@ Partial Public Class frmPrincipal
                         rs.MoveNext()
                     Loop
                 End If
+                rs.Close()
             End If
             rs = Nothing
             SetWindowTheme(lvSistemasAdmin.Handle, "explorer", Nothing)
@@ -115,7 +116,7 @@ Partial Public Class frmPrincipal
                 SQL &= "FROM sistemas, usuarios_empresas "
                 SQL &= "WHERE sistemas.id = usuarios_empresas.id_sistema "
                 SQL &= "AND usuarios_empresas.id_usuario = " & usuario.id & " AND sessao = 4 "
-                SQL &= "GROUP BY sistemas.nome, sistemas.caminho_exe, sistemas.prefixo_tabelas, sistemas.icone "
+                SQL &= "GROUP BY sistemas.nome, sistemas.descricao, sistemas.caminho_exe, sistemas.prefixo_tabelas, sistemas.icone "
                 SQL &= "ORDER BY sistemas.nome "
             End If
 
@@ -145,7 +146,7 @@ Partial Public Class frmPrincipal
                            New System.Windows.Forms.ListViewItem(New String() {
                                rs("nome").Value.ToString,
                                rs("descricao").Value.ToString,
-                               IIf(count = 1, "Verificando atualizações...", "Pronto"),
+                               IIf(count > 0, "Verificando atualizações...", "Pronto"),
                                rs("caminho_exe").Value.ToString
                                }, rs("nome").Value.ToString)
                         })
@@ -155,6 +156,7 @@ Partial Public Class frmPrincipal
                         rs.MoveNext()
                     Loop
                 End If
+                rs.Close()
             End If
             rs = Nothing
             SetWindowTheme(lvSistemasAtendimento.Handle, "explorer", Nothing)
@@ -194,7 +196,7 @@ Partial Public Class frmPrincipal
                 SQL &= "FROM sistemas, usuarios_empresas "
                 SQL &= "WHERE sistemas.id = usuarios_empresas.id_sistema "
                 SQL &= "AND usuarios_empresas.id_usuario = " & usuario.id & " AND sessao = 3 "
-                SQL &= "GROUP BY sistemas.nome, sistemas.caminho_exe, sistemas.prefixo_tabelas, sistemas.icone "
+                SQL &= "GROUP BY sistemas.nome, sistemas.descricao, sistemas.caminho_exe, sistemas.prefixo_tabelas, sistemas.icone "
                 SQL &= "ORDER BY sistemas.nome "
             End If
 
@@ -224,7 +226,7 @@ Partial Public Class frmPrincipal
                            New System.Windows.Forms.ListViewItem(New String() {
                                rs("nome").Value.ToString,
                                rs("descricao").Value.ToString,
-                               IIf(count = 1, "Verificando atualizações...", "Pronto"),
+                               IIf(count > 0, "Verificando atualizações...", "Pronto"),
                                rs("caminho_exe").Value.ToString
                                }, rs("nome").Value.ToString)
                         })
@@ -234,6 +236,7 @@ Partial Public Class frmPrincipal
                         rs.MoveNext()
                     Loop
                 End If
+                rs.Close()
             End If
             rs = Nothing
             SetWindowTheme(lvSistemasCom.Handle, "explorer", Nothing)
@@ -273,7 +276,7 @@ Partial Public Class frmPrincipal
                 SQL &= "FROM sistemas, usuarios_empresas "
                 SQL &= "WHERE sistemas.id = usuarios_empresas.id_sistema "
                 SQL &= "AND usuarios_empresas.id_usuario = " & usuario.id & " AND sessao = 5 "
-                SQL &= "GROUP BY sistemas.nome, sistemas.caminho_exe, sistemas.prefixo_tabelas, sistemas.icone "
+                SQL &= "GROUP BY sistemas.nome, sistemas.descricao, sistemas.caminho_exe, sistemas.prefixo_tabelas, sistemas.icone "
                 SQL &= "ORDER BY sistemas.nome "
             End If
 
@@ -303,7 +306,7 @@ Partial Public Class frmPrincipal
                            New System.Windows.Forms.ListViewItem(New String() {
                                rs("nome").Value.ToString,
                                rs("descricao").Value.ToString,
-                               IIf(count = 1, "Verificando atualizações...", "Pronto"),
+                               IIf(count > 0, "Verificando atualizações...", "Pronto"),
                                rs("caminho_exe").Value.ToString
                                }, rs("nome").Value.ToString)
                         })
@@ -313,6 +316,7 @@ Partial Public Class frmPrincipal
                         rs.MoveNext()
                     Loop
                 End If
+                rs.Close()
             End If
             rs = Nothing
             SetWindowTheme(lvSistemasDepto.Handle, "explorer", Nothing)
@@ -352,7 +356,7 @@ Partial Public Class frmPrincipal
                 SQL &= "FROM sistemas, usuarios_empresas "
                 SQL &= "WHERE sistemas.id = usuarios_empresas.id_sistema "
                 SQL &= "AND usuarios_empresas.id_usuario = " & usuario.id & " AND sessao = 6 "
-                SQL &= "GROUP BY sistemas.nome, sistemas.caminho_exe, sistemas.prefixo_tabelas, sistemas.icone "
+                SQL &= "GROUP BY sistemas.nome, sistemas.descricao, sistemas.caminho_exe, sistemas.prefixo_tabelas, sistemas.icone "
                 SQL &= "ORDER BY sistemas.nome "
             End If
 
@@ -382,7 +386,7 @@ Partial Public Class frmPrincipal
                            New System.Windows.Forms.ListViewItem(New String() {
                                rs("nome").Value.ToString,
                                rs("descricao").Value.ToString,
-                               IIf(count = 1, "Verificando atualizações...", "Pronto"),
+                               IIf(count > 0, "Verificando atualizações...", "Pronto"),
                                rs("caminho_exe").Value.ToString
                                }, rs("nome").Value.ToString)
                         })
@@ -392,6 +396,7 @@ Partial Public Class frmPrincipal
                         rs.MoveNext()
                     Loop
                 End If
+                rs.Close()
             End If
             rs = Nothing
             SetWindowTheme(lvSistemasContabil.Handle, "explorer", Nothing)

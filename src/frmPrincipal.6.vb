@@ -123,6 +123,7 @@ Partial Public Class frmPrincipal
             End If
 
             lvSistemasAdmin.Items(indexAssembly).SubItems(2).Text = "Atualizado"
+            Return True
         Catch ex As Exception
             MessageBox.Show("Ocorreu o Erro: " & Err.Description & " - Rotina: ExecutarAtualizacao_Administrativo" & "", "Aviso de Erro", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return False
@@ -249,6 +250,7 @@ Partial Public Class frmPrincipal
             End If
 
             lvSistemasCom.Items(indexAssembly).SubItems(2).Text = "Atualizado"
+            Return True
         Catch ex As Exception
             MessageBox.Show("Ocorreu o Erro: " & Err.Description & " - Rotina: ExecutarAtualizacao_Comercial" & "", "Aviso de Erro", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return False

@@ -194,6 +194,7 @@ Partial Public Class frmPrincipal
             End If
 
             lvSistemasAtendimento.Items(indexAssembly).SubItems(2).Text = "Atualizado"
+            Return True
 
         Catch ex As Exception
             MessageBox.Show("Ocorreu o Erro: " & Err.Description & " - Rotina: ExecutarAtualizacao_Atendimento", "Aviso de Erro", MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -389,6 +390,7 @@ Partial Public Class frmPrincipal
             End If
 
             lvSistemasDepto.Items(indexAssembly).SubItems(2).Text = "Atualizado"
+            Return True
 
         Catch ex As Exception
             MessageBox.Show("Ocorreu o Erro: " & Err.Description & " - Rotina: ExecutarAtualizacao_DeptoTecnico", "Aviso de Erro", MessageBoxButtons.OK, MessageBoxIcon.Error)

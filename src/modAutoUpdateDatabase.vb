@@ -28,10 +28,10 @@ Module modAutoUpdateDatabase
                         Counter = Mid(htmp, 11, 4)
                     ElseIf Counter > lastDB Then
                         If Left(htmp, 7) = "--- END" Then
-                            'Executa a última instrução de atualização do arquivo
+                            'Executa a última instrução de atualização do arquivo; se falhar, o bloco não é registrado e roda de novo no próximo login
                             If Trim(sql) <> "" Then
                                 Try
-                                    Executar(sql)
+                                    If Not Executar(sql) Then Exit Do
                                 Catch ex As Exception
 
                                 End Try
@@ -41,9 +41,9 @@ Module modAutoUpdateDatabase
                             reading_sql = False
                             sql = ""
                         ElseIf htmp = "/" And Trim(sql) <> "" Then
-                            'Executa uma instrução de atualização do arquivo
+                            'Executa uma instrução de atualização do arquivo; se falhar, as seguintes não rodam
                             Try
-                                Executar(sql)
+                                If Not Executar(sql) Then Exit Do
                             Catch ex As Exception
 
                             End Try

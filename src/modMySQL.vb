@@ -89,6 +89,7 @@ Module modMySQL
         oConn.Close()
         Exit Sub
 err_FillDataGrid:
+        If oConn IsNot Nothing Then oConn.Close()
         MsgBox(Err.Description, MsgBoxStyle.Exclamation)
     End Sub
 
@@ -98,7 +99,8 @@ err_FillDataGrid:
         sql = "SELECT LAST_INSERT_ID() AS `novo_id` "
         sql &= "FROM " & pTabela & " "
         If Consultar(sql, rs) = True Then
-            Return rs.Fields("novo_id").Value
+            GetLastInsertID = rs.Fields("novo_id").Value
+            rs.Close()
         End If
     End Function
 

@@ -19,6 +19,7 @@ Module modPermissaoMenu
                 profilePermissions.Add(rs.Fields("name").Value.ToString, rs.Fields("habilitado").Value)
                 rs.MoveNext()
             Loop
+            rs.Close()
         End If
     End Sub
 
@@ -56,6 +57,7 @@ Module modPermissaoMenu
                     rs.MoveNext()
                 Loop
             End If
+            rs.Close()
         End If
     End Sub
 
@@ -100,6 +102,7 @@ Module modPermissaoMenu
                     rs.MoveNext()
                 Loop
             End If
+            rs.Close()
         End If
     End Sub
 End Module

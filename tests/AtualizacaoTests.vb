@@ -50,7 +50,7 @@ Public Class AtualizacaoTests
         File.Delete(Path.Combine(PastaPrograma, "atualizacao-teste.exe"))
         File.Delete(Path.Combine(PastaPrograma, "update.dat"))
         Apoio.Conectar()
-        Executar("DELETE FROM `sistemas` WHERE `id` IN (71, 72)")
+        Executar("DELETE FROM `sistemas` WHERE `id` BETWEEN 71 AND 77")
         Executar("DELETE FROM `configuracao` WHERE `parametro` LIKE 'sistema.launcher.caminhoAutoUpdate' OR `parametro` LIKE 'sistema.launcher.proxy%'")
         Desconectar()
     End Sub
@@ -111,8 +111,11 @@ Public Class AtualizacaoTests
         Servir("atuteste/sub/b.txt", "b")
         Servir("atuteste/c.txt", "servidor")
         Apoio.Conectar()
-        Executar("DELETE FROM `sistemas` WHERE `id` IN (71, 72)")
+        Executar("DELETE FROM `sistemas` WHERE `id` BETWEEN 71 AND 77")
         Executar("INSERT INTO `sistemas` (`id`, `nome`, `descricao`, `caminho_exe`, `sessao`) VALUES (71, 'AtuTeste', 'Com update - Geral', ?, 1), (72, 'AtuSem', 'Sem update - Geral', '/nada/AtuSem.exe', 1)", Path.Combine(modulo, "AtuTeste.exe"))
+        For sessao = 2 To 6
+            Executar("INSERT INTO `sistemas` (`id`, `nome`, `caminho_exe`, `sessao`) VALUES (?, 'AtuSessao', '/nada/AtuSessao.exe', ?)", 71 + sessao, sessao)
+        Next
         Desconectar()
         Entrar()
 
@@ -127,6 +130,19 @@ Public Class AtualizacaoTests
         Assert.Contains(copias, Function(l) l.EndsWith("""" & Path.Combine(modulo, "sub", "b.txt") & """"))
         Dim sem = principal.lvSistemas.Items.Cast(Of ListViewItem).First(Function(i) i.Text = "AtuSem")
         Assert.Equal("Erro 404: update.dat", sem.SubItems(2).Text)
+
+        ' Uma atualização que termina sem erro devolve True, em cada sessão.
+        Dim atualizacoes As Func(Of Boolean)() = {Function() principal.ExecutarAtualizacao("vazio", modulo, 0, ""),
+                                                  Function() principal.ExecutarAtualizacao_Administrativo("vazio", modulo, 0, ""),
+                                                  Function() principal.ExecutarAtualizacao_Comercial("vazio", modulo, 0, ""),
+                                                  Function() principal.ExecutarAtualizacao_Atendimento("vazio", modulo, 0, ""),
+                                                  Function() principal.ExecutarAtualizacao_DeptoTecnico("vazio", modulo, 0, ""),
+                                                  Function() principal.ExecutarAtualizacao_Contabil("vazio", modulo, 0, "")}
+        For Each atualizar In atualizacoes
+            Directory.CreateDirectory(Path.Combine(PastaPrograma, "UPDATE", "vazio"))
+            File.WriteAllText(Path.Combine(PastaPrograma, "UPDATE", "vazio", "update.dat"), "")
+            Assert.True(atualizar())
+        Next
     End Sub
 
     <Fact>

@@ -32,7 +32,8 @@ Public Class CadastrosTests
 
     <Fact>
     Public Sub Usuarios_ObrigatoriosSalvarLocalizarEditarAcessosExcluir()
-        Preparar("DELETE FROM usuarios WHERE login = 'teste14'", "DELETE FROM usuarios_empresas WHERE id_sistema = 94",
+        Preparar("DELETE FROM usuarios WHERE login LIKE 'teste14%'", "DELETE FROM usuarios_empresas WHERE id_sistema = 94",
+                 "INSERT INTO usuarios (nome, login, senha, perfil_menu) VALUES ('Sem acesso 14', 'teste14b', '" & Crypt("abc") & "', 94)",
                  "REPLACE INTO permissao_menu (id_permissao, descricao) VALUES (94, 'Perfil 14')",
                  "REPLACE INTO sistemas (id, nome, prefixo_tabelas) VALUES (94, 'Sistema 14', 'tst14_')",
                  "CREATE DATABASE IF NOT EXISTS tst14_emp1", "CREATE DATABASE IF NOT EXISTS tst14_emp2")
@@ -85,12 +86,50 @@ Public Class CadastrosTests
             frm.cmbSistemas.SelectedIndex = frm.cmbSistemas.FindString("94. ")
             Assert.Equal(2, frm.lvEmpresas.CheckedItems.Count)
 
+            ' Um acesso recusado (sem perfil) não tira da lista o acesso já dado ao sistema.
+            frm.cbPerfilMenus.SelectedIndex = -1
+            Assert.Equal({"A necessário informar o perfil do menu."}, Apoio.ResponderDialogos(Sub() frm.btAdAcesso.PerformClick()))
+            Assert.Equal(1, frm.lvAcessos.Items.Count)
+
+            ' Um usuário sem acessos, localizado depois, mostra a lista vazia.
+            Dim idSemAcesso As Integer = Valor("SELECT `id` FROM `usuarios` WHERE `login` = 'teste14b'")
+            frm.txtCodigoUsuario.Text = idSemAcesso
+            Evento(frm.txtCodigoUsuario, "OnKeyPress", New KeyPressEventArgs(ChrW(13)))
+            Assert.Empty(frm.lvAcessos.Items)
+
+            ' Sem ser administrador, com o próprio cadastro aberto, não se grava nem exclui outro código digitado.
+            usuario.id = idSemAcesso
+            usuario.tipoAcesso = TipoAcesso.Limitado
+            frm.txtCodigoUsuario.Text = idSemAcesso
+            Evento(frm.txtCodigoUsuario, "OnKeyPress", New KeyPressEventArgs(ChrW(13)))
+            frm.txtCodigoUsuario.Text = id
+            Assert.Equal({"Você não tem permissão para alterar este usuário!", "Você não tem permissão para excluir este usuário!"},
+                         Apoio.ResponderDialogos(Sub()
+                                                     frm.botaoSalvar.PerformClick()
+                                                     frm.botaoExcluir.PerformClick()
+                                                 End Sub))
+            Assert.Equal("Teste 14 editado", Valor("SELECT `nome` FROM `usuarios` WHERE `id` = " & id))
+            usuario.id = 0
+            usuario.tipoAcesso = TipoAcesso.Administrador
+
+            ' Um usuário novo que o banco recusa (login longo demais) não grava acessos em outro usuário.
+            frm.botaoNovo.PerformClick()
+            frm.txtNomeCompleto.Text = "Longo 14"
+            frm.txtLogin.Text = "teste14" & New String("x"c, 50)
+            frm.txtSenha.Text = "abc"
+            frm.txtConfirmacaoSenha.Text = "abc"
+            frm.cbPerfilMenus.SelectedIndex = frm.cbPerfilMenus.FindString("94. ")
+            Assert.Single(Apoio.ResponderDialogos(Sub() frm.botaoSalvar.PerformClick()))
+            Assert.Equal(2, CInt(Valor("SELECT COUNT(*) FROM `usuarios_empresas` WHERE `id_usuario` = " & id)))
+
+            frm.txtCodigoUsuario.Text = id
+            Evento(frm.txtCodigoUsuario, "OnKeyPress", New KeyPressEventArgs(ChrW(13)))
             textos = Apoio.ResponderDialogos(Sub() frm.botaoExcluir.PerformClick(), DialogResult.Yes, DialogResult.OK)
             Assert.Equal("Usuário excluído com sucesso!", textos.Last)
             Assert.Null(Valor("SELECT `id` FROM `usuarios` WHERE `id` = " & id))
         Finally
             frm.Close()
-            Preparar("DELETE FROM usuarios WHERE login = 'teste14'", "DELETE FROM usuarios_empresas WHERE id_sistema = 94",
+            Preparar("DELETE FROM usuarios WHERE login LIKE 'teste14%'", "DELETE FROM usuarios_empresas WHERE id_sistema = 94",
                      "DELETE FROM permissao_menu WHERE id_permissao = 94", "DELETE FROM sistemas WHERE id = 94",
                      "DROP DATABASE IF EXISTS tst14_emp1", "DROP DATABASE IF EXISTS tst14_emp2")
         End Try
@@ -106,11 +145,23 @@ Public Class CadastrosTests
         frm.Show()
         Dim id As Integer
         Try
+            ' Um número digitado no código de um perfil novo não impede que o código gerado fique gravado.
             frm.btNovo.PerformClick()
+            frm.txtIdPerfil.Text = "7"
             frm.txtDescricaoPerfil.Text = "Perfil 15"
             frm.btSalvar.PerformClick()
+            frm.btSalvar.PerformClick()
+            Assert.Equal(1, CInt(Valor("SELECT COUNT(*) FROM `permissao_menu` WHERE `descricao` = 'Perfil 15'")))
             id = frm.txtIdPerfil.Text
             frm.btNovo.PerformClick()
+
+            ' Código digitado sem Enter não carrega a árvore; texto com Enter não acha perfil.
+            frm.txtIdPerfil.Text = id
+            frm.cbSistemas.SelectedIndex = frm.cbSistemas.FindString("95 - ")
+            Assert.Empty(frm.tvPermissoes.Nodes)
+            frm.txtIdPerfil.Text = "abc"
+            Evento(frm.txtIdPerfil, "OnKeyDown", New KeyEventArgs(Keys.Enter))
+            Assert.Equal("", frm.txtIdPerfil.Text)
 
             ' Procurar: duplo clique na linha do perfil.
             frm.btLocalizarPerfil.PerformClick()

@@ -29,10 +29,14 @@ Public Class ExcelTests
         Dim frm As New frmExportacaoTabelaExcel
         frm.Show()
         Try
+            ' O primeiro banco, escolhido ao abrir, já traz as suas tabelas.
+            Assert.Equal(0, frm.cmbBD.SelectedIndex)
+            Assert.NotEmpty(frm.cmbTabela.Items)
             frm.txtNmArquivo.Text = arquivo
             frm.cmbBD.SelectedItem = banco
             frm.cmbTabela.SelectedItem = "origem"
-            Return Apoio.ResponderDialogos(Sub() frm.btImportar.PerformClick())
+            Exportar = Apoio.ResponderDialogos(Sub() frm.btImportar.PerformClick())
+            Assert.True(frm.Enabled)
         Finally
             frm.Close()
         End Try
@@ -59,6 +63,9 @@ Public Class ExcelTests
         Assert.Equal(#12/5/2001#, folha.GetRow(2).GetCell(1).DateCellValue)
         Assert.Equal(99.99, folha.GetRow(2).GetCell(2).NumericCellValue)
         Assert.False(folha.GetRow(2).GetCell(0).CellStyle.GetFont(folha.Workbook).IsBold)
+
+        ' Uma pasta que não existe dá o erro, não o sucesso, e devolve o formulário.
+        Assert.StartsWith("Ocorreu o Erro: ", Exportar(Path.Combine(Path.GetTempPath, "nao-existe", "x.xls")).Single)
     End Sub
 
     <Fact>
@@ -121,6 +128,11 @@ Public Class ExcelTests
             End Sub
         relogio.Start()
         Try
+            ' Um SQL que falha avisa e não grava arquivo.
+            frm.txtSql.Text = "SELEC nome FROM " & banco & ".origem"
+            Assert.Equal({"Ocorreu um erro ao executar o SQL!"}, Apoio.ResponderDialogos(Sub() frm.btImportar.PerformClick()))
+            Assert.Empty(Directory.GetFiles(pasta))
+
             frm.txtSql.Text = "SELECT nome, nascimento, salario FROM " & banco & ".origem ORDER BY nome"
             Dim textos = Apoio.ResponderDialogos(Sub() frm.btImportar.PerformClick())
             Dim arquivo As String = Directory.GetFiles(pasta).Single

@@ -63,14 +63,23 @@ Public Class PrincipalTests
             Assert.Null(Entrar("admin", "errada", mensagens))
             Assert.Equal({"Login ou senha inválidos!"}, mensagens)
 
+            ' Um bloco cuja última instrução falha não fica registrado.
+            File.AppendAllLines(arquivo, {"--- BEG # 0003", "INSERT INTO `teste_db_update` VALUES (100)", "/", "INSERT INTO `teste_nao_existe` VALUES (1)", "--- END"})
             Dim principal = Entrar("admin", "admin")
             Assert.NotNull(principal)
             Assert.Matches("^(Bom dia|Boa tarde|Boa noite), Administrador$", principal.lblSaudacao.Text)
             principal.Close()
+            Assert.Equal("2", Valor("SELECT `valor` FROM `configuracao` WHERE `parametro` = 'sistema.launcher.versaoBancoDados'"))
+
+            ' Uma instrução do meio que falha para o bloco: as seguintes não rodam e ele não fica registrado.
+            File.WriteAllLines(arquivo, {"--- BEG # 0003", "INSERT INTO `teste_nao_existe` VALUES (1)", "/", "INSERT INTO `teste_db_update` VALUES (1000)", "--- END"})
+            Apoio.Conectar()
+            ResponderDialogos(Sub() UpdateDatabase())
+            Desconectar()
         Finally
             File.Delete(arquivo)
         End Try
-        Assert.Equal(15, CInt(Valor("SELECT SUM(`id`) FROM `teste_db_update`")))
+        Assert.Equal(115, CInt(Valor("SELECT SUM(`id`) FROM `teste_db_update`")))
         Assert.Equal("2", Valor("SELECT `valor` FROM `configuracao` WHERE `parametro` = 'sistema.launcher.versaoBancoDados'"))
         Assert.True(CInt(Valor("SELECT TIMESTAMPDIFF(SECOND, `ultimo_acesso`, NOW()) FROM `usuarios` WHERE `login` = 'admin'")) < 60)
     End Sub
@@ -96,15 +105,16 @@ Public Class PrincipalTests
         Dim figura As New Bitmap(8, 8)
         figura.Save(icone, Imaging.ImageFormat.Png)
         Apoio.Conectar()
-        Executar("DELETE FROM `sistemas` WHERE `id` BETWEEN 81 AND 86")
+        Executar("DELETE FROM `sistemas` WHERE `id` BETWEEN 81 AND 87")
         For sessao = 1 To 6
             Assert.True(Executar("INSERT INTO `sistemas` (`id`, `nome`, `caminho_exe`, `icone`, `sessao`) VALUES (?, ?, ?, ?, ?)", 80 + sessao, "Sessao" & sessao, "/nada/Sessao" & sessao & ".exe", icone.ToArray, sessao))
         Next
+        Executar("INSERT INTO `sistemas` (`id`, `nome`, `caminho_exe`, `sessao`) VALUES (87, 'Outro1', '/nada/Outro1.exe', 1)")
         Executar("REPLACE INTO `empresa` (`sigla`, `logotipo`) VALUES ('AAA', ?)", icone.ToArray)
         Executar("DELETE FROM `usuarios` WHERE `login` = 'limitado'")
         Executar("INSERT INTO `usuarios` (`nome`, `login`, `senha`) VALUES ('Limitado', 'limitado', ?)", Crypt("x"))
-        Executar("DELETE FROM `usuarios_empresas` WHERE `id_sistema` BETWEEN 81 AND 86")
-        Executar("INSERT INTO `usuarios_empresas` (`id_usuario`, `empresa`, `id_sistema`) SELECT `id`, 'emp', 82 FROM `usuarios` WHERE `login` = 'limitado'")
+        Executar("DELETE FROM `usuarios_empresas` WHERE `id_sistema` BETWEEN 81 AND 87")
+        Executar("INSERT INTO `usuarios_empresas` (`id_usuario`, `empresa`, `id_sistema`) SELECT `usuarios`.`id`, 'emp', `sistemas`.`id` FROM `usuarios`, `sistemas` WHERE `login` = 'limitado' AND `sistemas`.`id` BETWEEN 81 AND 86")
         Desconectar()
 
         Dim principal = Entrar("admin", "admin")
@@ -123,9 +133,19 @@ Public Class PrincipalTests
         Assert.Equal(New Rectangle(40, 30, 900, 600), principal.Bounds)
         principal.Close()
 
-        principal = Entrar("limitado", "x")
-        Assert.Contains("Sessao2", principal.lvSistemasAdmin.Items.Cast(Of ListViewItem).Select(Function(i) i.Text))
-        Assert.DoesNotContain("Sessao1", principal.lvSistemas.Items.Cast(Of ListViewItem).Select(Function(i) i.Text))
+        ' Um usuário limitado vê só os seus, também num servidor que exige o GROUP BY completo.
+        Dim modo As String = Valor("SELECT @@GLOBAL.sql_mode")
+        Preparar("SET GLOBAL sql_mode = 'ONLY_FULL_GROUP_BY," & modo & "'")
+        Try
+            principal = Entrar("limitado", "x")
+        Finally
+            Preparar("SET GLOBAL sql_mode = '" & modo & "'")
+        End Try
+        listas = {principal.lvSistemas, principal.lvSistemasAdmin, principal.lvSistemasCom, principal.lvSistemasAtendimento, principal.lvSistemasDepto, principal.lvSistemasContabil}
+        For sessao = 1 To 6
+            Assert.Contains("Sessao" & sessao, listas(sessao - 1).Items.Cast(Of ListViewItem).Select(Function(i) i.Text))
+        Next
+        Assert.DoesNotContain("Outro1", principal.lvSistemas.Items.Cast(Of ListViewItem).Select(Function(i) i.Text))
         principal.Close()
     End Sub
 

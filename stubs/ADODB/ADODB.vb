@@ -290,6 +290,10 @@ Namespace ADODB
         Public Function Read() As Byte()
             Return bytes
         End Function
+
+        Public Sub Close()
+            bytes = Nothing
+        End Sub
     End Class
 
 End Namespace
