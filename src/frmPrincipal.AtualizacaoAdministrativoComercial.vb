@@ -10,122 +10,119 @@ Partial Public Class frmPrincipal
             Dim linhas() As String = File.ReadAllLines(My.Application.Info.DirectoryPath & "\UPDATE\" & assembly & "\update.dat")
             File.Delete(My.Application.Info.DirectoryPath & "\UPDATE\" & assembly & "\update.dat")
 
-            Dim aUpdateClient() As String
-            Dim Uupdate As String = ""
+            Dim arrArquivo() As String
+            Dim caminho As String = ""
 
-            Dim lDataUpdate As Date
-            Dim aVersion() As String
-            Dim AUpdate() As String
-            Dim patchGeral As String
-            Dim mCount As Integer = 0
+            Dim dataAtualizacao As Date
+            Dim arrVersao() As String
+            Dim arrUpdate() As String
+            Dim arquivosUpdate As String
+            Dim totalArquivos As Integer = 0
             For Each update As String In linhas
                 If Trim(update) = "" Then Exit For
-                aUpdateClient = update.Split(";")
-                Uupdate = aUpdateClient(0)
-                If Not CaminhoDentroDaPasta(My.Application.Info.DirectoryPath & "\UPDATE\" & assembly, Uupdate) OrElse Not CaminhoDentroDaPasta(systemPath, Uupdate) Then
-                    MsgBox("Nome de arquivo inválido na lista de atualização: `" & Uupdate & "`!" & vbCrLf & vbCrLf & "A atualização será cancelada!", vbExclamation)
+                arrArquivo = update.Split(";")
+                caminho = arrArquivo(0)
+                If Not CaminhoDentroDaPasta(My.Application.Info.DirectoryPath & "\UPDATE\" & assembly, caminho) OrElse Not CaminhoDentroDaPasta(systemPath, caminho) Then
+                    MsgBox("Nome de arquivo inválido na lista de atualização: `" & caminho & "`!" & vbCrLf & vbCrLf & "A atualização será cancelada!", vbExclamation)
                     Return False
                 End If
-                aVersion = aUpdateClient(1).Split(".")
-                lDataUpdate = aUpdateClient(2)
-                If File.Exists(systemPath & "\" & Uupdate) Then
-                    If aVersion(0) = "0" And aVersion(1) = "0" And aVersion(2) = "0" And aVersion(3) = "0" Then
-                        If Not lDataUpdate < File.GetLastWriteTimeUtc(systemPath & "\" & Uupdate) Then
-                            mCount += 1
+                arrVersao = arrArquivo(1).Split(".")
+                dataAtualizacao = arrArquivo(2)
+                If File.Exists(systemPath & "\" & caminho) Then
+                    If arrVersao(0) = "0" And arrVersao(1) = "0" And arrVersao(2) = "0" And arrVersao(3) = "0" Then
+                        If Not dataAtualizacao < File.GetLastWriteTimeUtc(systemPath & "\" & caminho) Then
+                            totalArquivos += 1
                         End If
                     Else
-                        If New Version(aUpdateClient(1)) > New Version(GetFileVersion(systemPath & "\" & Uupdate)) Then
-                            mCount += 1
+                        If New Version(arrArquivo(1)) > New Version(GetFileVersion(systemPath & "\" & caminho)) Then
+                            totalArquivos += 1
                         End If
                     End If
                 Else
-                    mCount += 1
+                    totalArquivos += 1
                 End If
             Next
 
             pBarGeral.Minimum = 0
-            pBarGeral.Maximum = mCount
+            pBarGeral.Maximum = totalArquivos
             pBarGeral.Value = pBarGeral.Minimum
             For Each update As String In linhas
                 If Trim(update) = "" Then Exit For
-                aUpdateClient = update.Split(";")
-                Uupdate = aUpdateClient(0)
-                aVersion = aUpdateClient(1).Split(".")
-                lDataUpdate = aUpdateClient(2)
+                arrArquivo = update.Split(";")
+                caminho = arrArquivo(0)
+                arrVersao = arrArquivo(1).Split(".")
+                dataAtualizacao = arrArquivo(2)
 
-                If File.Exists(systemPath & "\" & Uupdate) Then
-                    If aVersion(0) = "0" And aVersion(1) = "0" And aVersion(2) = "0" And aVersion(3) = "0" Then
-                        If Not lDataUpdate < File.GetLastWriteTimeUtc(systemPath & "\" & Uupdate) Then
-                            resultDownload = modPrincipal.DownloadFile(modPrincipal.caminhoAutoUpdate & assembly & "/" & Replace(Uupdate, "\", "/"), My.Application.Info.DirectoryPath & "\UPDATE\" & assembly & "\" & Uupdate, pBarArquivo, Nothing, Nothing, 0, "", "", "")
+                If File.Exists(systemPath & "\" & caminho) Then
+                    If arrVersao(0) = "0" And arrVersao(1) = "0" And arrVersao(2) = "0" And arrVersao(3) = "0" Then
+                        If Not dataAtualizacao < File.GetLastWriteTimeUtc(systemPath & "\" & caminho) Then
+                            resultDownload = modPrincipal.DownloadFile(modPrincipal.caminhoAutoUpdate & assembly & "/" & Replace(caminho, "\", "/"), My.Application.Info.DirectoryPath & "\UPDATE\" & assembly & "\" & caminho, pBarArquivo, Nothing, Nothing, False, "", "", "")
                             pBarGeral.PerformStep()
-                            lvSistemasAdmin.Items(indexAssembly).SubItems(2).Text = "Atualizando módulo (" & Math.Round(CDbl(pBarGeral.Value / pBarGeral.Maximum * 100), 0) & "%)"
+                            lvSistemasAdmin.Items(indexAssembly).SubItems(2).Text = "Atualizando módulo (" & Math.Round(pBarGeral.Value / pBarGeral.Maximum * 100, 0) & "%)"
                             If resultDownload <> "" Then
-                                If resultDownload.Contains("404") Then mensagem = "Erro 404: " & Uupdate
-                                MsgBox("Ocorreu um erro ao fazer o download do arquivo `" & Uupdate & "`!" & vbCrLf & vbCrLf & resultDownload & vbCrLf & vbCrLf & "A atualização será cancelada!", vbExclamation)
+                                If resultDownload.Contains("404") Then mensagem = "Erro 404: " & caminho
+                                MsgBox("Ocorreu um erro ao fazer o download do arquivo `" & caminho & "`!" & vbCrLf & vbCrLf & resultDownload & vbCrLf & vbCrLf & "A atualização será cancelada!", vbExclamation)
                                 Return False
                             End If
                         End If
                     Else
-                        If New Version(aUpdateClient(1)) > New Version(GetFileVersion(systemPath & "\" & Uupdate)) Then
-                            resultDownload = modPrincipal.DownloadFile(modPrincipal.caminhoAutoUpdate & assembly & "/" & Replace(Uupdate, "\", "/"), My.Application.Info.DirectoryPath & "\UPDATE\" & assembly & "\" & Uupdate, pBarArquivo, Nothing, Nothing, 0, "", "", "")
+                        If New Version(arrArquivo(1)) > New Version(GetFileVersion(systemPath & "\" & caminho)) Then
+                            resultDownload = modPrincipal.DownloadFile(modPrincipal.caminhoAutoUpdate & assembly & "/" & Replace(caminho, "\", "/"), My.Application.Info.DirectoryPath & "\UPDATE\" & assembly & "\" & caminho, pBarArquivo, Nothing, Nothing, False, "", "", "")
                             pBarGeral.PerformStep()
-                            lvSistemasAdmin.Items(indexAssembly).SubItems(2).Text = "Atualizando módulo (" & Math.Round(CDbl(pBarGeral.Value / pBarGeral.Maximum * 100), 0) & "%)"
+                            lvSistemasAdmin.Items(indexAssembly).SubItems(2).Text = "Atualizando módulo (" & Math.Round(pBarGeral.Value / pBarGeral.Maximum * 100, 0) & "%)"
                             If resultDownload <> "" Then
-                                If resultDownload.Contains("404") Then mensagem = "Erro 404: " & Uupdate
-                                MsgBox("Ocorreu um erro ao fazer o download do arquivo `" & Uupdate & "`!" & vbCrLf & vbCrLf & resultDownload & vbCrLf & vbCrLf & "A atualização será cancelada!", vbExclamation)
+                                If resultDownload.Contains("404") Then mensagem = "Erro 404: " & caminho
+                                MsgBox("Ocorreu um erro ao fazer o download do arquivo `" & caminho & "`!" & vbCrLf & vbCrLf & resultDownload & vbCrLf & vbCrLf & "A atualização será cancelada!", vbExclamation)
                                 Return False
                             End If
                         End If
                     End If
                 Else
-                    resultDownload = modPrincipal.DownloadFile(modPrincipal.caminhoAutoUpdate & assembly & "/" & Replace(Uupdate, "\", "/"), My.Application.Info.DirectoryPath & "\UPDATE\" & assembly & "\" & Uupdate, pBarArquivo, Nothing, Nothing, 0, "", "", "")
+                    resultDownload = modPrincipal.DownloadFile(modPrincipal.caminhoAutoUpdate & assembly & "/" & Replace(caminho, "\", "/"), My.Application.Info.DirectoryPath & "\UPDATE\" & assembly & "\" & caminho, pBarArquivo, Nothing, Nothing, False, "", "", "")
                     pBarGeral.PerformStep()
-                    lvSistemasAdmin.Items(indexAssembly).SubItems(2).Text = "Atualizando módulo (" & Math.Round(CDbl(pBarGeral.Value / pBarGeral.Maximum * 100), 0) & "%)"
+                    lvSistemasAdmin.Items(indexAssembly).SubItems(2).Text = "Atualizando módulo (" & Math.Round(pBarGeral.Value / pBarGeral.Maximum * 100, 0) & "%)"
                     If resultDownload <> "" Then
-                        If resultDownload.Contains("404") Then mensagem = "Erro 404: " & Uupdate
-                        MsgBox("Ocorreu um erro ao fazer o download do arquivo `" & Uupdate & "`!" & vbCrLf & vbCrLf & resultDownload & vbCrLf & vbCrLf & "A atualização será cancelada!", vbExclamation)
+                        If resultDownload.Contains("404") Then mensagem = "Erro 404: " & caminho
+                        MsgBox("Ocorreu um erro ao fazer o download do arquivo `" & caminho & "`!" & vbCrLf & vbCrLf & resultDownload & vbCrLf & vbCrLf & "A atualização será cancelada!", vbExclamation)
                         Return False
                     End If
                 End If
             Next
-            AUpdate = Nothing 'Guarda os arquivos que serão atualizados
-            patchGeral = ""
+            arrUpdate = Nothing 'Guarda os arquivos que serão atualizados
+            arquivosUpdate = ""
 
-            ReDim AUpdate(-1)
-            ListarArquivosPasta(My.Application.Info.DirectoryPath & "\UPDATE\" & assembly, AUpdate)
-            If AUpdate.Count > 0 Then
-                patchGeral = "chcp 1252" & vbCrLf & vbCrLf
-                patchGeral &= "@ECHO OFF" & vbCrLf & vbCrLf
-                patchGeral &= ":loop" & vbCrLf
-                patchGeral &= "TASKKILL /FI ""USERNAME eq " & Environment.UserName & """ /IM " & assembly & ".exe" & vbCrLf
-                patchGeral &= "TASKLIST /FI ""USERNAME eq " & Environment.UserName & """ /FI ""IMAGENAME eq " & assembly & ".exe"" 2>NUL | FIND /I /N """ & assembly & ".exe"">NUL" & vbCrLf
-                patchGeral &= "IF ""%ERRORLEVEL%""==""0"" GOTO loop" & vbCrLf & vbCrLf
-                patchGeral &= ":copia" & vbCrLf
+            ReDim arrUpdate(-1)
+            ListarArquivosPasta(My.Application.Info.DirectoryPath & "\UPDATE\" & assembly, arrUpdate)
+            If arrUpdate.Count > 0 Then
+                arquivosUpdate = "chcp 1252" & vbCrLf & vbCrLf
+                arquivosUpdate &= "@ECHO OFF" & vbCrLf & vbCrLf
+                arquivosUpdate &= ":loop" & vbCrLf
+                arquivosUpdate &= "TASKKILL /FI ""USERNAME eq " & Environment.UserName & """ /IM " & assembly & ".exe" & vbCrLf
+                arquivosUpdate &= "TASKLIST /FI ""USERNAME eq " & Environment.UserName & """ /FI ""IMAGENAME eq " & assembly & ".exe"" 2>NUL | FIND /I /N """ & assembly & ".exe"">NUL" & vbCrLf
+                arquivosUpdate &= "IF ""%ERRORLEVEL%""==""0"" GOTO loop" & vbCrLf & vbCrLf
+                arquivosUpdate &= ":copia" & vbCrLf
 
                 Dim sb As New System.Text.StringBuilder(255)
                 Dim Pathdestino As String
-                Dim PathMaior As String
 
-                For Each s As String In AUpdate
+                For Each s As String In arrUpdate
                     Pathdestino = systemPath & Replace(s, My.Application.Info.DirectoryPath & "\UPDATE\" & assembly, "")
                     CriarPastas(Pathdestino)
 
-                    PathMaior = IO.Path.GetDirectoryName(s)
-                    GetShortPathName(PathMaior, sb, sb.Capacity)
+                    GetShortPathName(IO.Path.GetDirectoryName(s), sb, sb.Capacity)
 
-                    patchGeral &= "COPY """ & sb.ToString & "\" & IO.Path.GetFileName(s) & """ """ & Pathdestino & """" & vbCrLf
+                    arquivosUpdate &= "COPY """ & sb.ToString & "\" & IO.Path.GetFileName(s) & """ """ & Pathdestino & """" & vbCrLf
                 Next
 
-                PathMaior = My.Application.Info.DirectoryPath
-                GetShortPathName(PathMaior, sb, sb.Capacity)
-                File.WriteAllText(My.Application.Info.DirectoryPath & "\UPDATE\" & assembly & "\update.bat", patchGeral, System.Text.Encoding.Default)
+                GetShortPathName(My.Application.Info.DirectoryPath, sb, sb.Capacity)
+                File.WriteAllText(My.Application.Info.DirectoryPath & "\UPDATE\" & assembly & "\update.bat", arquivosUpdate, System.Text.Encoding.Default)
                 Shell(My.Application.Info.DirectoryPath & "\UPDATE\" & assembly & "\update.bat", AppWinStyle.NormalFocus)
             End If
 
             lvSistemasAdmin.Items(indexAssembly).SubItems(2).Text = "Atualizado"
             Return True
         Catch ex As Exception
-            MessageBox.Show("Ocorreu o Erro: " & Err.Description & " - Rotina: ExecutarAtualizacao_Administrativo" & "", "Aviso de Erro", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            MessageBox.Show("Ocorreu o Erro: " & Err.Description & " - Rotina: ExecutarAtualizacao_Administrativo", "Aviso de Erro", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return False
         End Try
     End Function
@@ -137,122 +134,119 @@ Partial Public Class frmPrincipal
             Dim linhas() As String = File.ReadAllLines(My.Application.Info.DirectoryPath & "\UPDATE\" & assembly & "\update.dat")
             File.Delete(My.Application.Info.DirectoryPath & "\UPDATE\" & assembly & "\update.dat")
 
-            Dim aUpdateClient() As String
-            Dim Uupdate As String = ""
+            Dim arrArquivo() As String
+            Dim caminho As String = ""
 
-            Dim lDataUpdate As Date
-            Dim aVersion() As String
-            Dim AUpdate() As String
-            Dim patchGeral As String
-            Dim mCount As Integer = 0
+            Dim dataAtualizacao As Date
+            Dim arrVersao() As String
+            Dim arrUpdate() As String
+            Dim arquivosUpdate As String
+            Dim totalArquivos As Integer = 0
             For Each update As String In linhas
                 If Trim(update) = "" Then Exit For
-                aUpdateClient = update.Split(";")
-                Uupdate = aUpdateClient(0)
-                If Not CaminhoDentroDaPasta(My.Application.Info.DirectoryPath & "\UPDATE\" & assembly, Uupdate) OrElse Not CaminhoDentroDaPasta(systemPath, Uupdate) Then
-                    MsgBox("Nome de arquivo inválido na lista de atualização: `" & Uupdate & "`!" & vbCrLf & vbCrLf & "A atualização será cancelada!", vbExclamation)
+                arrArquivo = update.Split(";")
+                caminho = arrArquivo(0)
+                If Not CaminhoDentroDaPasta(My.Application.Info.DirectoryPath & "\UPDATE\" & assembly, caminho) OrElse Not CaminhoDentroDaPasta(systemPath, caminho) Then
+                    MsgBox("Nome de arquivo inválido na lista de atualização: `" & caminho & "`!" & vbCrLf & vbCrLf & "A atualização será cancelada!", vbExclamation)
                     Return False
                 End If
-                aVersion = aUpdateClient(1).Split(".")
-                lDataUpdate = aUpdateClient(2)
-                If File.Exists(systemPath & "\" & Uupdate) Then
-                    If aVersion(0) = "0" And aVersion(1) = "0" And aVersion(2) = "0" And aVersion(3) = "0" Then
-                        If Not lDataUpdate < File.GetLastWriteTimeUtc(systemPath & "\" & Uupdate) Then
-                            mCount += 1
+                arrVersao = arrArquivo(1).Split(".")
+                dataAtualizacao = arrArquivo(2)
+                If File.Exists(systemPath & "\" & caminho) Then
+                    If arrVersao(0) = "0" And arrVersao(1) = "0" And arrVersao(2) = "0" And arrVersao(3) = "0" Then
+                        If Not dataAtualizacao < File.GetLastWriteTimeUtc(systemPath & "\" & caminho) Then
+                            totalArquivos += 1
                         End If
                     Else
-                        If New Version(aUpdateClient(1)) > New Version(GetFileVersion(systemPath & "\" & Uupdate)) Then
-                            mCount += 1
+                        If New Version(arrArquivo(1)) > New Version(GetFileVersion(systemPath & "\" & caminho)) Then
+                            totalArquivos += 1
                         End If
                     End If
                 Else
-                    mCount += 1
+                    totalArquivos += 1
                 End If
             Next
 
             pBarGeral.Minimum = 0
-            pBarGeral.Maximum = mCount
+            pBarGeral.Maximum = totalArquivos
             pBarGeral.Value = pBarGeral.Minimum
             For Each update As String In linhas
                 If Trim(update) = "" Then Exit For
-                aUpdateClient = update.Split(";")
-                Uupdate = aUpdateClient(0)
-                aVersion = aUpdateClient(1).Split(".")
-                lDataUpdate = aUpdateClient(2)
+                arrArquivo = update.Split(";")
+                caminho = arrArquivo(0)
+                arrVersao = arrArquivo(1).Split(".")
+                dataAtualizacao = arrArquivo(2)
 
-                If File.Exists(systemPath & "\" & Uupdate) Then
-                    If aVersion(0) = "0" And aVersion(1) = "0" And aVersion(2) = "0" And aVersion(3) = "0" Then
-                        If Not lDataUpdate < File.GetLastWriteTimeUtc(systemPath & "\" & Uupdate) Then
-                            resultDownload = modPrincipal.DownloadFile(modPrincipal.caminhoAutoUpdate & assembly & "/" & Replace(Uupdate, "\", "/"), My.Application.Info.DirectoryPath & "\UPDATE\" & assembly & "\" & Uupdate, pBarArquivo, Nothing, Nothing, 0, "", "", "")
+                If File.Exists(systemPath & "\" & caminho) Then
+                    If arrVersao(0) = "0" And arrVersao(1) = "0" And arrVersao(2) = "0" And arrVersao(3) = "0" Then
+                        If Not dataAtualizacao < File.GetLastWriteTimeUtc(systemPath & "\" & caminho) Then
+                            resultDownload = modPrincipal.DownloadFile(modPrincipal.caminhoAutoUpdate & assembly & "/" & Replace(caminho, "\", "/"), My.Application.Info.DirectoryPath & "\UPDATE\" & assembly & "\" & caminho, pBarArquivo, Nothing, Nothing, False, "", "", "")
                             pBarGeral.PerformStep()
-                            lvSistemasCom.Items(indexAssembly).SubItems(2).Text = "Atualizando módulo (" & Math.Round(CDbl(pBarGeral.Value / pBarGeral.Maximum * 100), 0) & "%)"
+                            lvSistemasCom.Items(indexAssembly).SubItems(2).Text = "Atualizando módulo (" & Math.Round(pBarGeral.Value / pBarGeral.Maximum * 100, 0) & "%)"
                             If resultDownload <> "" Then
-                                If resultDownload.Contains("404") Then mensagem = "Erro 404: " & Uupdate
-                                MsgBox("Ocorreu um erro ao fazer o download do arquivo `" & Uupdate & "`!" & vbCrLf & vbCrLf & resultDownload & vbCrLf & vbCrLf & "A atualização será cancelada!", vbExclamation)
+                                If resultDownload.Contains("404") Then mensagem = "Erro 404: " & caminho
+                                MsgBox("Ocorreu um erro ao fazer o download do arquivo `" & caminho & "`!" & vbCrLf & vbCrLf & resultDownload & vbCrLf & vbCrLf & "A atualização será cancelada!", vbExclamation)
                                 Return False
                             End If
                         End If
                     Else
-                        If New Version(aUpdateClient(1)) > New Version(GetFileVersion(systemPath & "\" & Uupdate)) Then
-                            resultDownload = modPrincipal.DownloadFile(modPrincipal.caminhoAutoUpdate & assembly & "/" & Replace(Uupdate, "\", "/"), My.Application.Info.DirectoryPath & "\UPDATE\" & assembly & "\" & Uupdate, pBarArquivo, Nothing, Nothing, 0, "", "", "")
+                        If New Version(arrArquivo(1)) > New Version(GetFileVersion(systemPath & "\" & caminho)) Then
+                            resultDownload = modPrincipal.DownloadFile(modPrincipal.caminhoAutoUpdate & assembly & "/" & Replace(caminho, "\", "/"), My.Application.Info.DirectoryPath & "\UPDATE\" & assembly & "\" & caminho, pBarArquivo, Nothing, Nothing, False, "", "", "")
                             pBarGeral.PerformStep()
-                            lvSistemasCom.Items(indexAssembly).SubItems(2).Text = "Atualizando módulo (" & Math.Round(CDbl(pBarGeral.Value / pBarGeral.Maximum * 100), 0) & "%)"
+                            lvSistemasCom.Items(indexAssembly).SubItems(2).Text = "Atualizando módulo (" & Math.Round(pBarGeral.Value / pBarGeral.Maximum * 100, 0) & "%)"
                             If resultDownload <> "" Then
-                                If resultDownload.Contains("404") Then mensagem = "Erro 404: " & Uupdate
-                                MsgBox("Ocorreu um erro ao fazer o download do arquivo `" & Uupdate & "`!" & vbCrLf & vbCrLf & resultDownload & vbCrLf & vbCrLf & "A atualização será cancelada!", vbExclamation)
+                                If resultDownload.Contains("404") Then mensagem = "Erro 404: " & caminho
+                                MsgBox("Ocorreu um erro ao fazer o download do arquivo `" & caminho & "`!" & vbCrLf & vbCrLf & resultDownload & vbCrLf & vbCrLf & "A atualização será cancelada!", vbExclamation)
                                 Return False
                             End If
                         End If
                     End If
                 Else
-                    resultDownload = modPrincipal.DownloadFile(modPrincipal.caminhoAutoUpdate & assembly & "/" & Replace(Uupdate, "\", "/"), My.Application.Info.DirectoryPath & "\UPDATE\" & assembly & "\" & Uupdate, pBarArquivo, Nothing, Nothing, 0, "", "", "")
+                    resultDownload = modPrincipal.DownloadFile(modPrincipal.caminhoAutoUpdate & assembly & "/" & Replace(caminho, "\", "/"), My.Application.Info.DirectoryPath & "\UPDATE\" & assembly & "\" & caminho, pBarArquivo, Nothing, Nothing, False, "", "", "")
                     pBarGeral.PerformStep()
-                    lvSistemasCom.Items(indexAssembly).SubItems(2).Text = "Atualizando módulo (" & Math.Round(CDbl(pBarGeral.Value / pBarGeral.Maximum * 100), 0) & "%)"
+                    lvSistemasCom.Items(indexAssembly).SubItems(2).Text = "Atualizando módulo (" & Math.Round(pBarGeral.Value / pBarGeral.Maximum * 100, 0) & "%)"
                     If resultDownload <> "" Then
-                        If resultDownload.Contains("404") Then mensagem = "Erro 404: " & Uupdate
-                        MsgBox("Ocorreu um erro ao fazer o download do arquivo `" & Uupdate & "`!" & vbCrLf & vbCrLf & resultDownload & vbCrLf & vbCrLf & "A atualização será cancelada!", vbExclamation)
+                        If resultDownload.Contains("404") Then mensagem = "Erro 404: " & caminho
+                        MsgBox("Ocorreu um erro ao fazer o download do arquivo `" & caminho & "`!" & vbCrLf & vbCrLf & resultDownload & vbCrLf & vbCrLf & "A atualização será cancelada!", vbExclamation)
                         Return False
                     End If
                 End If
             Next
-            AUpdate = Nothing 'Guarda os arquivos que serão atualizados
-            patchGeral = ""
+            arrUpdate = Nothing 'Guarda os arquivos que serão atualizados
+            arquivosUpdate = ""
 
-            ReDim AUpdate(-1)
-            ListarArquivosPasta(My.Application.Info.DirectoryPath & "\UPDATE\" & assembly, AUpdate)
-            If AUpdate.Count > 0 Then
-                patchGeral = "chcp 1252" & vbCrLf & vbCrLf
-                patchGeral &= "@ECHO OFF" & vbCrLf & vbCrLf
-                patchGeral &= ":loop" & vbCrLf
-                patchGeral &= "TASKKILL /FI ""USERNAME eq " & Environment.UserName & """ /IM " & assembly & ".exe" & vbCrLf
-                patchGeral &= "TASKLIST /FI ""USERNAME eq " & Environment.UserName & """ /FI ""IMAGENAME eq " & assembly & ".exe"" 2>NUL | FIND /I /N """ & assembly & ".exe"">NUL" & vbCrLf
-                patchGeral &= "IF ""%ERRORLEVEL%""==""0"" GOTO loop" & vbCrLf & vbCrLf
-                patchGeral &= ":copia" & vbCrLf
+            ReDim arrUpdate(-1)
+            ListarArquivosPasta(My.Application.Info.DirectoryPath & "\UPDATE\" & assembly, arrUpdate)
+            If arrUpdate.Count > 0 Then
+                arquivosUpdate = "chcp 1252" & vbCrLf & vbCrLf
+                arquivosUpdate &= "@ECHO OFF" & vbCrLf & vbCrLf
+                arquivosUpdate &= ":loop" & vbCrLf
+                arquivosUpdate &= "TASKKILL /FI ""USERNAME eq " & Environment.UserName & """ /IM " & assembly & ".exe" & vbCrLf
+                arquivosUpdate &= "TASKLIST /FI ""USERNAME eq " & Environment.UserName & """ /FI ""IMAGENAME eq " & assembly & ".exe"" 2>NUL | FIND /I /N """ & assembly & ".exe"">NUL" & vbCrLf
+                arquivosUpdate &= "IF ""%ERRORLEVEL%""==""0"" GOTO loop" & vbCrLf & vbCrLf
+                arquivosUpdate &= ":copia" & vbCrLf
 
                 Dim sb As New System.Text.StringBuilder(255)
                 Dim Pathdestino As String
-                Dim PathMaior As String
 
-                For Each s As String In AUpdate
+                For Each s As String In arrUpdate
                     Pathdestino = systemPath & Replace(s, My.Application.Info.DirectoryPath & "\UPDATE\" & assembly, "")
                     CriarPastas(Pathdestino)
 
-                    PathMaior = IO.Path.GetDirectoryName(s)
-                    GetShortPathName(PathMaior, sb, sb.Capacity)
+                    GetShortPathName(IO.Path.GetDirectoryName(s), sb, sb.Capacity)
 
-                    patchGeral &= "COPY """ & sb.ToString & "\" & IO.Path.GetFileName(s) & """ """ & Pathdestino & """" & vbCrLf
+                    arquivosUpdate &= "COPY """ & sb.ToString & "\" & IO.Path.GetFileName(s) & """ """ & Pathdestino & """" & vbCrLf
                 Next
 
-                PathMaior = My.Application.Info.DirectoryPath
-                GetShortPathName(PathMaior, sb, sb.Capacity)
-                File.WriteAllText(My.Application.Info.DirectoryPath & "\UPDATE\" & assembly & "\update.bat", patchGeral, System.Text.Encoding.Default)
+                GetShortPathName(My.Application.Info.DirectoryPath, sb, sb.Capacity)
+                File.WriteAllText(My.Application.Info.DirectoryPath & "\UPDATE\" & assembly & "\update.bat", arquivosUpdate, System.Text.Encoding.Default)
                 Shell(My.Application.Info.DirectoryPath & "\UPDATE\" & assembly & "\update.bat", AppWinStyle.NormalFocus)
             End If
 
             lvSistemasCom.Items(indexAssembly).SubItems(2).Text = "Atualizado"
             Return True
         Catch ex As Exception
-            MessageBox.Show("Ocorreu o Erro: " & Err.Description & " - Rotina: ExecutarAtualizacao_Comercial" & "", "Aviso de Erro", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            MessageBox.Show("Ocorreu o Erro: " & Err.Description & " - Rotina: ExecutarAtualizacao_Comercial", "Aviso de Erro", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return False
         End Try
     End Function

@@ -85,7 +85,7 @@ Partial Public Class frmPrincipal
                                 Dim sourcePath As String = caminhoAutoUpdate & assembly & "/" & Replace(arquivo, "\", "/")
                                 Dim destinationPath As String = My.Application.Info.DirectoryPath & "\UPDATE\" & assembly & "\" & arquivo
 
-                                erro = DownloadFile(sourcePath, destinationPath, pBarArquivo, Nothing, Nothing, 0, "", "", "")
+                                erro = DownloadFile(sourcePath, destinationPath, pBarArquivo, Nothing, Nothing, False, "", "", "")
 
                                 pBarGeral.PerformStep()
 
@@ -106,7 +106,7 @@ Partial Public Class frmPrincipal
                                 Dim sourcePath As String = caminhoAutoUpdate & assembly & "/" & Replace(arquivo, "\", "/")
                                 Dim destinationPath As String = My.Application.Info.DirectoryPath & "\UPDATE\" & assembly & "\" & arquivo
 
-                                erro = DownloadFile(sourcePath, destinationPath, pBarArquivo, Nothing, Nothing, 0, "", "", "")
+                                erro = DownloadFile(sourcePath, destinationPath, pBarArquivo, Nothing, Nothing, False, "", "", "")
 
                                 pBarGeral.PerformStep()
 
@@ -127,7 +127,7 @@ Partial Public Class frmPrincipal
                         Dim sourcePath As String = caminhoAutoUpdate & assembly & "/" & Replace(arquivo, "\", "/")
                         Dim destinationPath As String = My.Application.Info.DirectoryPath & "\UPDATE\" & assembly & "\" & arquivo
 
-                        erro = DownloadFile(sourcePath, destinationPath, pBarArquivo, Nothing, Nothing, 0, "", "", "")
+                        erro = DownloadFile(sourcePath, destinationPath, pBarArquivo, Nothing, Nothing, False, "", "", "")
 
                         pBarGeral.PerformStep()
 
@@ -152,7 +152,7 @@ Partial Public Class frmPrincipal
 
             Dim arquivosUpdate() As String = Nothing
             Dim arquivoBAT As String = ""
-            Dim Retorno As New System.Text.StringBuilder(255)
+            Dim shortPath As New System.Text.StringBuilder(255)
             Dim caminhoFinal As String
 
             ReDim arquivosUpdate(-1)
@@ -177,13 +177,13 @@ Partial Public Class frmPrincipal
 
                     Call CriarPastas(caminhoFinal)
 
-                    GetShortPathName(Path.GetDirectoryName(arq), Retorno, Retorno.Capacity)
+                    GetShortPathName(Path.GetDirectoryName(arq), shortPath, shortPath.Capacity)
 
-                    arquivoBAT = arquivoBAT & "COPY """ & Retorno.ToString & "\" & Path.GetFileName(arq) & """ """ & caminhoFinal & """" & vbNewLine
+                    arquivoBAT = arquivoBAT & "COPY """ & shortPath.ToString & "\" & Path.GetFileName(arq) & """ """ & caminhoFinal & """" & vbNewLine
 
                 Next
 
-                GetShortPathName(My.Application.Info.DirectoryPath, Retorno, Retorno.Capacity)
+                GetShortPathName(My.Application.Info.DirectoryPath, shortPath, shortPath.Capacity)
 
                 System.IO.File.WriteAllText(My.Application.Info.DirectoryPath & "\UPDATE\" & assembly & "\update.bat", arquivoBAT, System.Text.Encoding.Default)
 
@@ -281,7 +281,7 @@ Partial Public Class frmPrincipal
                                 Dim sourcePath As String = caminhoAutoUpdate & assembly & "/" & Replace(arquivo, "\", "/")
                                 Dim destinationPath As String = My.Application.Info.DirectoryPath & "\UPDATE\" & assembly & "\" & arquivo
 
-                                erro = DownloadFile(sourcePath, destinationPath, pBarArquivo, Nothing, Nothing, 0, "", "", "")
+                                erro = DownloadFile(sourcePath, destinationPath, pBarArquivo, Nothing, Nothing, False, "", "", "")
 
                                 pBarGeral.PerformStep()
 
@@ -302,7 +302,7 @@ Partial Public Class frmPrincipal
                                 Dim sourcePath As String = caminhoAutoUpdate & assembly & "/" & Replace(arquivo, "\", "/")
                                 Dim destinationPath As String = My.Application.Info.DirectoryPath & "\UPDATE\" & assembly & "\" & arquivo
 
-                                erro = DownloadFile(sourcePath, destinationPath, pBarArquivo, Nothing, Nothing, 0, "", "", "")
+                                erro = DownloadFile(sourcePath, destinationPath, pBarArquivo, Nothing, Nothing, False, "", "", "")
 
                                 pBarGeral.PerformStep()
 
@@ -323,7 +323,7 @@ Partial Public Class frmPrincipal
                         Dim sourcePath As String = caminhoAutoUpdate & assembly & "/" & Replace(arquivo, "\", "/")
                         Dim destinationPath As String = My.Application.Info.DirectoryPath & "\UPDATE\" & assembly & "\" & arquivo
 
-                        erro = DownloadFile(sourcePath, destinationPath, pBarArquivo, Nothing, Nothing, 0, "", "", "")
+                        erro = DownloadFile(sourcePath, destinationPath, pBarArquivo, Nothing, Nothing, False, "", "", "")
 
                         pBarGeral.PerformStep()
 
@@ -348,7 +348,7 @@ Partial Public Class frmPrincipal
 
             Dim arquivosUpdate() As String = Nothing
             Dim arquivoBAT As String = ""
-            Dim Retorno As New System.Text.StringBuilder(255)
+            Dim shortPath As New System.Text.StringBuilder(255)
             Dim caminhoFinal As String
 
             ReDim arquivosUpdate(-1)
@@ -373,13 +373,13 @@ Partial Public Class frmPrincipal
 
                     Call CriarPastas(caminhoFinal)
 
-                    GetShortPathName(Path.GetDirectoryName(arq), Retorno, Retorno.Capacity)
+                    GetShortPathName(Path.GetDirectoryName(arq), shortPath, shortPath.Capacity)
 
-                    arquivoBAT = arquivoBAT & "COPY """ & Retorno.ToString & "\" & Path.GetFileName(arq) & """ """ & caminhoFinal & """" & vbNewLine
+                    arquivoBAT = arquivoBAT & "COPY """ & shortPath.ToString & "\" & Path.GetFileName(arq) & """ """ & caminhoFinal & """" & vbNewLine
 
                 Next
 
-                GetShortPathName(My.Application.Info.DirectoryPath, Retorno, Retorno.Capacity)
+                GetShortPathName(My.Application.Info.DirectoryPath, shortPath, shortPath.Capacity)
 
                 System.IO.File.WriteAllText(My.Application.Info.DirectoryPath & "\UPDATE\" & assembly & "\update.bat", arquivoBAT, System.Text.Encoding.Default)
 

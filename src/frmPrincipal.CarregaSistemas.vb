@@ -48,16 +48,16 @@ Partial Public Class frmPrincipal
                     lvSistemasAdmin.LargeImageList = imlIcones50
 
                     Do Until rs.EOF
-                        Dim divAssy As String = Path.GetFileNameWithoutExtension(rs("caminho_exe").Value.ToString)
-                        Dim count As Integer = Process.GetProcessesByName(divAssy).Count()
+                        Dim strSistema As String = Path.GetFileNameWithoutExtension(rs("caminho_exe").Value.ToString)
+                        Dim count As Integer = Process.GetProcessesByName(strSistema).Count()
 
                         If count = 0 Then
-                            assemblies_Administrativo.Add(New AssemblyInfo With {.assembly = divAssy, .path = Path.GetDirectoryName(rs("caminho_exe").Value.ToString),
+                            assemblies_Administrativo.Add(New AssemblyInfo With {.assembly = strSistema, .path = Path.GetDirectoryName(rs("caminho_exe").Value.ToString),
                                 .index = rs.AbsolutePosition() - 1})
                         End If
 
                         If Not IsDBNull(rs("icone").Value) Then
-                            binary = CType(rs("icone").Value, Byte())
+                            binary = rs("icone").Value
                             Dim ms As New MemoryStream(binary)
                             imlIcones50.Images.Add(rs("nome").Value, Drawing.Image.FromStream(ms))
                         End If
@@ -128,16 +128,16 @@ Partial Public Class frmPrincipal
                     lvSistemasAtendimento.LargeImageList = imlIcones50
 
                     Do Until rs.EOF
-                        Dim divAssy As String = Path.GetFileNameWithoutExtension(rs("caminho_exe").Value.ToString)
-                        Dim count As Integer = Process.GetProcessesByName(divAssy).Count()
+                        Dim strSistema As String = Path.GetFileNameWithoutExtension(rs("caminho_exe").Value.ToString)
+                        Dim count As Integer = Process.GetProcessesByName(strSistema).Count()
 
                         If count = 0 Then
-                            assemblies_Atendimento.Add(New AssemblyInfo With {.assembly = divAssy, .path = Path.GetDirectoryName(rs("caminho_exe").Value.ToString),
+                            assemblies_Atendimento.Add(New AssemblyInfo With {.assembly = strSistema, .path = Path.GetDirectoryName(rs("caminho_exe").Value.ToString),
                                 .index = rs.AbsolutePosition() - 1})
                         End If
 
                         If Not IsDBNull(rs("icone").Value) Then
-                            binary = CType(rs("icone").Value, Byte())
+                            binary = rs("icone").Value
                             Dim ms As New MemoryStream(binary)
                             imlIcones50.Images.Add(rs("nome").Value, Drawing.Image.FromStream(ms))
                         End If
@@ -208,16 +208,16 @@ Partial Public Class frmPrincipal
                     lvSistemasCom.LargeImageList = imlIcones50
 
                     Do Until rs.EOF
-                        Dim divAssy As String = Path.GetFileNameWithoutExtension(rs("caminho_exe").Value.ToString)
-                        Dim count As Integer = Process.GetProcessesByName(divAssy).Count()
+                        Dim strSistema As String = Path.GetFileNameWithoutExtension(rs("caminho_exe").Value.ToString)
+                        Dim count As Integer = Process.GetProcessesByName(strSistema).Count()
 
                         If count = 0 Then
-                            assemblies_Comercial.Add(New AssemblyInfo With {.assembly = divAssy, .path = Path.GetDirectoryName(rs("caminho_exe").Value.ToString),
+                            assemblies_Comercial.Add(New AssemblyInfo With {.assembly = strSistema, .path = Path.GetDirectoryName(rs("caminho_exe").Value.ToString),
                                 .index = rs.AbsolutePosition() - 1})
                         End If
 
                         If Not IsDBNull(rs("icone").Value) Then
-                            binary = CType(rs("icone").Value, Byte())
+                            binary = rs("icone").Value
                             Dim ms As New MemoryStream(binary)
                             imlIcones50.Images.Add(rs("nome").Value, Drawing.Image.FromStream(ms))
                         End If
@@ -288,16 +288,16 @@ Partial Public Class frmPrincipal
                     lvSistemasDepto.LargeImageList = imlIcones50
 
                     Do Until rs.EOF
-                        Dim divAssy As String = Path.GetFileNameWithoutExtension(rs("caminho_exe").Value.ToString)
-                        Dim count As Integer = Process.GetProcessesByName(divAssy).Count()
+                        Dim strSistema As String = Path.GetFileNameWithoutExtension(rs("caminho_exe").Value.ToString)
+                        Dim count As Integer = Process.GetProcessesByName(strSistema).Count()
 
                         If count = 0 Then
-                            assemblies_DeptoTecnico.Add(New AssemblyInfo With {.assembly = divAssy, .path = Path.GetDirectoryName(rs("caminho_exe").Value.ToString),
+                            assemblies_DeptoTecnico.Add(New AssemblyInfo With {.assembly = strSistema, .path = Path.GetDirectoryName(rs("caminho_exe").Value.ToString),
                                 .index = rs.AbsolutePosition() - 1})
                         End If
 
                         If Not IsDBNull(rs("icone").Value) Then
-                            binary = CType(rs("icone").Value, Byte())
+                            binary = rs("icone").Value
                             Dim ms As New MemoryStream(binary)
                             imlIcones50.Images.Add(rs("nome").Value, Drawing.Image.FromStream(ms))
                         End If
@@ -368,16 +368,16 @@ Partial Public Class frmPrincipal
                     lvSistemasContabil.LargeImageList = imlIcones50
 
                     Do Until rs.EOF
-                        Dim divAssy As String = Path.GetFileNameWithoutExtension(rs("caminho_exe").Value.ToString)
-                        Dim count As Integer = Process.GetProcessesByName(divAssy).Count()
+                        Dim strSistema As String = Path.GetFileNameWithoutExtension(rs("caminho_exe").Value.ToString)
+                        Dim count As Integer = Process.GetProcessesByName(strSistema).Count()
 
                         If count = 0 Then
-                            assemblies_Contabil.Add(New AssemblyInfo With {.assembly = divAssy, .path = Path.GetDirectoryName(rs("caminho_exe").Value.ToString),
+                            assemblies_Contabil.Add(New AssemblyInfo With {.assembly = strSistema, .path = Path.GetDirectoryName(rs("caminho_exe").Value.ToString),
                                 .index = rs.AbsolutePosition() - 1})
                         End If
 
                         If Not IsDBNull(rs("icone").Value) Then
-                            binary = CType(rs("icone").Value, Byte())
+                            binary = rs("icone").Value
                             Dim ms As New MemoryStream(binary)
                             imlIcones50.Images.Add(rs("nome").Value, Drawing.Image.FromStream(ms))
                         End If

@@ -57,7 +57,7 @@ Partial Public Class frmPrincipal
                 If (File.Exists(systemPath & "\" & arquivo)) Then
                     If versao(0) = "0" And versao(1) = "0" And versao(2) = "0" And versao(3) = "0" Then
                         If data_arquivos >= File.GetLastWriteTimeUtc(systemPath & "\" & arquivo) Then
-                            erro = DownloadFile(String.Concat(caminhoAutoUpdate, assembly, "/", Replace(arquivo, "\", "/")), String.Concat(My.Application.Info.DirectoryPath, "\UPDATE\", assembly, "\", arquivo), pBarArquivo, Nothing, Nothing, 0, "", "", "")
+                            erro = DownloadFile(String.Concat(caminhoAutoUpdate, assembly, "/", Replace(arquivo, "\", "/")), String.Concat(My.Application.Info.DirectoryPath, "\UPDATE\", assembly, "\", arquivo), pBarArquivo, Nothing, Nothing, False, "", "", "")
                             pBarGeral.PerformStep()
                             lvSistemasContabil.Items(indexAssembly).SubItems(2).Text = "Atualizando módulo (" & Math.Round(pBarGeral.Value / pBarGeral.Maximum * 100, 0) & "%)"
                             If erro <> "" Then
@@ -70,7 +70,7 @@ Partial Public Class frmPrincipal
                         End If
                     Else
                         If New Version(linha(1)) > New Version(GetFileVersion(systemPath & "\" & arquivo)) Then
-                            erro = DownloadFile(String.Concat(caminhoAutoUpdate, assembly, "/", Replace(arquivo, "\", "/")), String.Concat(My.Application.Info.DirectoryPath, "\UPDATE\", assembly, "\", arquivo), pBarArquivo, Nothing, Nothing, 0, "", "", "")
+                            erro = DownloadFile(String.Concat(caminhoAutoUpdate, assembly, "/", Replace(arquivo, "\", "/")), String.Concat(My.Application.Info.DirectoryPath, "\UPDATE\", assembly, "\", arquivo), pBarArquivo, Nothing, Nothing, False, "", "", "")
                             pBarGeral.PerformStep()
                             lvSistemasContabil.Items(indexAssembly).SubItems(2).Text = "Atualizando módulo (" & Math.Round(pBarGeral.Value / pBarGeral.Maximum * 100, 0) & "%)"
                             If erro <> "" Then
@@ -83,7 +83,7 @@ Partial Public Class frmPrincipal
                         End If
                     End If
                 Else
-                    erro = DownloadFile(String.Concat(caminhoAutoUpdate, assembly, "/", Replace(arquivo, "\", "/")), String.Concat(My.Application.Info.DirectoryPath, "\UPDATE\", assembly, "\", arquivo), pBarArquivo, Nothing, Nothing, 0, "", "", "")
+                    erro = DownloadFile(String.Concat(caminhoAutoUpdate, assembly, "/", Replace(arquivo, "\", "/")), String.Concat(My.Application.Info.DirectoryPath, "\UPDATE\", assembly, "\", arquivo), pBarArquivo, Nothing, Nothing, False, "", "", "")
                     pBarGeral.PerformStep()
                     lvSistemasContabil.Items(indexAssembly).SubItems(2).Text = "Atualizando módulo (" & Math.Round(pBarGeral.Value / pBarGeral.Maximum * 100, 0) & "%)"
                     If erro <> "" Then
@@ -97,28 +97,28 @@ Partial Public Class frmPrincipal
             Next
 
             Dim arquivos() As String = Nothing
-            Dim s_arquivos As String = ""
+            Dim arquivoBAT As String = ""
 
             ReDim arquivos(-1)
             ListarArquivosPasta(String.Concat(My.Application.Info.DirectoryPath, "\UPDATE\", assembly), arquivos)
             If arquivos.Count > 0 Then
-                s_arquivos = "chcp 1252" & vbNewLine & vbNewLine
-                s_arquivos &= "@ECHO OFF" & vbNewLine & vbNewLine
-                s_arquivos &= ":loop" & vbNewLine
-                s_arquivos &= "TASKKILL /FI ""USERNAME eq " & Environment.UserName & """ /IM " & assembly & ".exe" & vbNewLine
-                s_arquivos &= "TASKLIST /FI ""USERNAME eq " & Environment.UserName & """ /FI ""IMAGENAME eq " & assembly & ".exe"" 2>NUL | FIND /I /N """ & assembly & ".exe"">NUL" & vbNewLine
-                s_arquivos &= "IF ""%ERRORLEVEL%""==""0"" GOTO loop" & vbNewLine & vbNewLine
-                s_arquivos &= ":copia" & vbNewLine
+                arquivoBAT = "chcp 1252" & vbNewLine & vbNewLine
+                arquivoBAT &= "@ECHO OFF" & vbNewLine & vbNewLine
+                arquivoBAT &= ":loop" & vbNewLine
+                arquivoBAT &= "TASKKILL /FI ""USERNAME eq " & Environment.UserName & """ /IM " & assembly & ".exe" & vbNewLine
+                arquivoBAT &= "TASKLIST /FI ""USERNAME eq " & Environment.UserName & """ /FI ""IMAGENAME eq " & assembly & ".exe"" 2>NUL | FIND /I /N """ & assembly & ".exe"">NUL" & vbNewLine
+                arquivoBAT &= "IF ""%ERRORLEVEL%""==""0"" GOTO loop" & vbNewLine & vbNewLine
+                arquivoBAT &= ":copia" & vbNewLine
                 Dim buffer As New StringBuilder(255)
                 For Each nome In arquivos
-                    Dim novonome = systemPath & Replace(nome, My.Application.Info.DirectoryPath & "\UPDATE\" & assembly, "")
-                    CriarPastas(novonome)
+                    Dim caminhoDestino = systemPath & Replace(nome, My.Application.Info.DirectoryPath & "\UPDATE\" & assembly, "")
+                    CriarPastas(caminhoDestino)
                     GetShortPathName(Path.GetDirectoryName(nome), buffer, buffer.Capacity)
-                    s_arquivos &= "COPY """ & buffer.ToString & "\" & Path.GetFileName(nome) & """ """ & novonome & """" & vbNewLine
+                    arquivoBAT &= "COPY """ & buffer.ToString & "\" & Path.GetFileName(nome) & """ """ & caminhoDestino & """" & vbNewLine
                 Next
                 GetShortPathName(My.Application.Info.DirectoryPath, buffer, buffer.Capacity)
 
-                File.WriteAllText(My.Application.Info.DirectoryPath & "\UPDATE\" & assembly & "\update.bat", s_arquivos, Encoding.Default)
+                File.WriteAllText(My.Application.Info.DirectoryPath & "\UPDATE\" & assembly & "\update.bat", arquivoBAT, Encoding.Default)
                 Shell(My.Application.Info.DirectoryPath & "\UPDATE\" & assembly & "\update.bat", AppWinStyle.NormalFocus)
             End If
 
@@ -136,7 +136,7 @@ Partial Public Class frmPrincipal
 
 
             For Each asb As AssemblyInfo In assemblies_Contabil
-                erro = DownloadFile(String.Concat(caminhoAutoUpdate, TrataNomeAssembly(asb.assembly), "/", "update.dat"), String.Concat(My.Application.Info.DirectoryPath, "\UPDATE\", TrataNomeAssembly(asb.assembly), "\update.dat"), Nothing, Nothing, Nothing, 0, "", "", "")
+                erro = DownloadFile(String.Concat(caminhoAutoUpdate, TrataNomeAssembly(asb.assembly), "/", "update.dat"), String.Concat(My.Application.Info.DirectoryPath, "\UPDATE\", TrataNomeAssembly(asb.assembly), "\update.dat"), Nothing, Nothing, Nothing, False, "", "", "")
 
                 ' caso infome `erro`, ignora e continua o processo com o próximo assembly
                 If erro = "" Then
@@ -157,8 +157,8 @@ Partial Public Class frmPrincipal
     Private Sub lvSistemas_DoubleClick_1(ByVal sender As Object, ByVal e As EventArgs) Handles lvSistemas.DoubleClick
         Try
             If lvSistemas.SelectedItems.Count = 1 Then
-                Dim a() As String = Split(lvSistemas.SelectedItems.Item(0).SubItems(1).Text, "-")
-                Dim sistema = Trim(a(0))
+                Dim partes() As String = Split(lvSistemas.SelectedItems.Item(0).SubItems(1).Text, "-")
+                Dim sistema = Trim(partes(0))
                 If lvSistemas.SelectedItems.Item(0).SubItems(2).Text.Contains("Atualizando") Then
                     ShowCenteredMessageBox.ShowMsgBox(Me, "Este módulo está sendo atualizado!" & vbNewLine & vbNewLine & _
                     "Aguarde o fim do processo de atualização.", nomeSistema, MessageBoxButtons.OK, MessageBoxIcon.Warning)
@@ -192,8 +192,8 @@ Partial Public Class frmPrincipal
 
             If Consultar(strSQL, objRS) Then
                 If objRS.RecordCount > 0 Then
-                    Dim contanter As Byte() = objRS.Fields("logotipo").Value
-                    Dim stream As New MemoryStream(contanter)
+                    Dim logotipo As Byte() = objRS.Fields("logotipo").Value
+                    Dim stream As New MemoryStream(logotipo)
                     PictureBox2.Image = Image.FromStream(stream)
                 End If
                 objRS.Close()

@@ -171,7 +171,7 @@ Partial Public Class frmPrincipal
         Try
 
 
-            lvSistemas.View = IIf(lvSistemas.View < 4, lvSistemas.View + 1, 0)
+            lvSistemas.View = IIf(lvSistemas.View < View.Tile, lvSistemas.View + 1, View.LargeIcon)
 
             '* Ajusta o tamnho das colunas
             For Each MyColumn As ColumnHeader In lvSistemas.Columns
@@ -179,7 +179,7 @@ Partial Public Class frmPrincipal
             Next
 
 
-            lvSistemasAdmin.View = IIf(lvSistemasAdmin.View < 4, lvSistemasAdmin.View + 1, 0)
+            lvSistemasAdmin.View = IIf(lvSistemasAdmin.View < View.Tile, lvSistemasAdmin.View + 1, View.LargeIcon)
 
             '* Ajusta o tamnho das colunas
             For Each MyColumn As ColumnHeader In lvSistemasAdmin.Columns
@@ -187,28 +187,28 @@ Partial Public Class frmPrincipal
             Next
 
 
-            lvSistemasCom.View = IIf(lvSistemasCom.View < 4, lvSistemasCom.View + 1, 0)
+            lvSistemasCom.View = IIf(lvSistemasCom.View < View.Tile, lvSistemasCom.View + 1, View.LargeIcon)
 
             '* Ajusta o tamnho das colunas
             For Each MyColumn As ColumnHeader In lvSistemasCom.Columns
                 MyColumn.AutoResize(ColumnHeaderAutoResizeStyle.ColumnContent)
             Next
 
-            lvSistemasAtendimento.View = IIf(lvSistemasAtendimento.View < 4, lvSistemasAtendimento.View + 1, 0)
+            lvSistemasAtendimento.View = IIf(lvSistemasAtendimento.View < View.Tile, lvSistemasAtendimento.View + 1, View.LargeIcon)
 
             '* Ajusta o tamnho das colunas
             For Each MyColumn As ColumnHeader In lvSistemasAtendimento.Columns
                 MyColumn.AutoResize(ColumnHeaderAutoResizeStyle.ColumnContent)
             Next
 
-            lvSistemasDepto.View = IIf(lvSistemasDepto.View < 4, lvSistemasDepto.View + 1, 0)
+            lvSistemasDepto.View = IIf(lvSistemasDepto.View < View.Tile, lvSistemasDepto.View + 1, View.LargeIcon)
 
             '* Ajusta o tamnho das colunas
             For Each MyColumn As ColumnHeader In lvSistemasDepto.Columns
                 MyColumn.AutoResize(ColumnHeaderAutoResizeStyle.ColumnContent)
             Next
 
-            lvSistemasContabil.View = IIf(lvSistemasContabil.View < 4, lvSistemasContabil.View + 1, 0)
+            lvSistemasContabil.View = IIf(lvSistemasContabil.View < View.Tile, lvSistemasContabil.View + 1, View.LargeIcon)
 
             '* Ajusta o tamnho das colunas
             For Each MyColumn As ColumnHeader In lvSistemasContabil.Columns
@@ -257,7 +257,7 @@ Partial Public Class frmPrincipal
                 '* Carrega o arquivo "update.dat", com a lista dos arquivos que serão baixados
 
 
-                downloadResult = DownloadFile(caminhoAutoUpdate & TrataNomeAssembly([assembly].assembly) & "/update.dat", My.Application.Info.DirectoryPath & "\UPDATE\" & TrataNomeAssembly([assembly].assembly) & "\update.dat", Nothing, Nothing, Nothing, 0, "", "", "")
+                downloadResult = DownloadFile(caminhoAutoUpdate & TrataNomeAssembly([assembly].assembly) & "/update.dat", My.Application.Info.DirectoryPath & "\UPDATE\" & TrataNomeAssembly([assembly].assembly) & "\update.dat", Nothing, Nothing, Nothing, False, "", "", "")
 
                 '* Inicia o processo caso não haja erro no download
                 If downloadResult = "" Then

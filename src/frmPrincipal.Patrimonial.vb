@@ -67,7 +67,7 @@ Partial Public Class frmPrincipal
                     If arrVersao(0) = "0" And arrVersao(1) = "0" And arrVersao(2) = "0" And arrVersao(3) = "0" Then
                         '
                         If dataAtualizacao >= File.GetLastWriteTimeUtc(systemPath & "\" & caminho) Then
-                            strDownload = DownloadFile(caminhoAutoUpdate & assembly & "/" & Replace(caminho, "\", "/"), My.Application.Info.DirectoryPath & "\UPDATE\" & assembly & "\" & caminho, pBarArquivo, Nothing, Nothing, 0, "", "", "")
+                            strDownload = DownloadFile(caminhoAutoUpdate & assembly & "/" & Replace(caminho, "\", "/"), My.Application.Info.DirectoryPath & "\UPDATE\" & assembly & "\" & caminho, pBarArquivo, Nothing, Nothing, False, "", "", "")
                             '
                             pBarGeral.PerformStep()
                             lvSistemas.Items(indexAssembly).SubItems(2).Text = "Atualizando módulo (" & Math.Round((pBarGeral.Value / pBarGeral.Maximum) * 100, 0) & "%)"
@@ -81,7 +81,7 @@ Partial Public Class frmPrincipal
                         End If
                     Else
                         If New Version(arrArquivo(1)) > New Version(GetFileVersion(systemPath & "\" & caminho)) Then
-                            strDownload = DownloadFile(caminhoAutoUpdate & assembly & "/" & Replace(caminho, "\", "/"), My.Application.Info.DirectoryPath & "\UPDATE\" & assembly & "\" & caminho, pBarArquivo, Nothing, Nothing, 0, "", "", "")
+                            strDownload = DownloadFile(caminhoAutoUpdate & assembly & "/" & Replace(caminho, "\", "/"), My.Application.Info.DirectoryPath & "\UPDATE\" & assembly & "\" & caminho, pBarArquivo, Nothing, Nothing, False, "", "", "")
                             '
                             pBarGeral.PerformStep()
                             lvSistemas.Items(indexAssembly).SubItems(2).Text = "Atualizando módulo (" & Math.Round((pBarGeral.Value / pBarGeral.Maximum) * 100, 0) & "%)"
@@ -95,7 +95,7 @@ Partial Public Class frmPrincipal
                         End If
                     End If
                 Else
-                    strDownload = DownloadFile(caminhoAutoUpdate & assembly & "/" & Replace(caminho, "\", "/"), My.Application.Info.DirectoryPath & "\UPDATE\" & assembly & "\" & caminho, pBarArquivo, Nothing, Nothing, 0, "", "", "")
+                    strDownload = DownloadFile(caminhoAutoUpdate & assembly & "/" & Replace(caminho, "\", "/"), My.Application.Info.DirectoryPath & "\UPDATE\" & assembly & "\" & caminho, pBarArquivo, Nothing, Nothing, False, "", "", "")
                     '
                     pBarGeral.PerformStep()
                     lvSistemas.Items(indexAssembly).SubItems(2).Text = "Atualizando módulo (" & Math.Round((pBarGeral.Value / pBarGeral.Maximum) * 100, 0) & "%)"

@@ -95,7 +95,7 @@ Partial Public Class frmPrincipal
             For Each assembly In assemblies_Administrativo
                 Dim caminho_update As String = caminhoAutoUpdate & TrataNomeAssembly(assembly.assembly) & "/update.dat"
                 Dim caminho_update_local As String = My.Application.Info.DirectoryPath & "\UPDATE\" & TrataNomeAssembly(assembly.assembly) & "\update.dat"
-                V_Status_download = DownloadFile(caminho_update, caminho_update_local, Nothing, Nothing, Nothing, 0, "", "", "")
+                V_Status_download = DownloadFile(caminho_update, caminho_update_local, Nothing, Nothing, Nothing, False, "", "", "")
 
                 If V_Status_download = "" Then
                     'significa que o download foi executado com sucesso
@@ -122,7 +122,7 @@ Partial Public Class frmPrincipal
             For Each assembly In assemblies_Comercial
                 Dim caminho_update As String = caminhoAutoUpdate & TrataNomeAssembly(assembly.assembly) & "/update.dat"
                 Dim caminho_update_local As String = My.Application.Info.DirectoryPath & "\UPDATE\" & TrataNomeAssembly(assembly.assembly) & "\update.dat"
-                V_Status_download = DownloadFile(caminho_update, caminho_update_local, Nothing, Nothing, Nothing, 0, "", "", "")
+                V_Status_download = DownloadFile(caminho_update, caminho_update_local, Nothing, Nothing, Nothing, False, "", "", "")
 
                 If V_Status_download = "" Then
                     'significa que o download foi executado com sucesso
@@ -149,7 +149,7 @@ Partial Public Class frmPrincipal
             For Each assembly In assemblies_Atendimento
                 Dim caminho_update As String = caminhoAutoUpdate & TrataNomeAssembly(assembly.assembly) & "/update.dat"
                 Dim caminho_update_local As String = My.Application.Info.DirectoryPath & "\UPDATE\" & TrataNomeAssembly(assembly.assembly) & "\update.dat"
-                V_Status_download = DownloadFile(caminho_update, caminho_update_local, Nothing, Nothing, Nothing, 0, "", "", "")
+                V_Status_download = DownloadFile(caminho_update, caminho_update_local, Nothing, Nothing, Nothing, False, "", "", "")
 
                 If V_Status_download = "" Then
                     'significa que o download foi executado com sucesso
@@ -176,7 +176,7 @@ Partial Public Class frmPrincipal
             For Each assembly In assemblies_DeptoTecnico
                 Dim caminho_update As String = caminhoAutoUpdate & TrataNomeAssembly(assembly.assembly) & "/update.dat"
                 Dim caminho_update_local As String = My.Application.Info.DirectoryPath & "\UPDATE\" & TrataNomeAssembly(assembly.assembly) & "\update.dat"
-                V_Status_download = DownloadFile(caminho_update, caminho_update_local, Nothing, Nothing, Nothing, 0, "", "", "")
+                V_Status_download = DownloadFile(caminho_update, caminho_update_local, Nothing, Nothing, Nothing, False, "", "", "")
 
                 If V_Status_download = "" Then
                     'significa que o download foi executado com sucesso

@@ -18,14 +18,14 @@ Namespace Global.AutoUpdate
                 lblMensagem.Text = "Verificando os arquivos..."
                 Me.Refresh()
                 If Directory.Exists(pastaUpdate) Then Directory.Delete(pastaUpdate, True)
-                Dim erro As String = Launcher.modPrincipal.DownloadFile(caminho & arquivo, pastaUpdate & "\" & arquivo, Nothing, Nothing, Nothing, 0, "", "", "")
+                Dim erro As String = Launcher.modPrincipal.DownloadFile(caminho & arquivo, pastaUpdate & "\" & arquivo, Nothing, Nothing, Nothing, False, "", "", "")
                 If erro = "" Then
                     Dim novos As List(Of String) = ArquivosNovos(File.ReadAllLines(pastaUpdate & "\" & arquivo), pastaPrograma)
                     File.Delete(pastaUpdate & "\" & arquivo)
                     pBarGeral.Maximum = novos.Count
                     For Each arquivo In novos
                         lblMensagem.Text = "Baixando `" & arquivo & "`..."
-                        erro = Launcher.modPrincipal.DownloadFile(caminho & Replace(arquivo, "\", "/"), pastaUpdate & "\" & arquivo, pBarArquivo, Nothing, Nothing, 0, "", "", "")
+                        erro = Launcher.modPrincipal.DownloadFile(caminho & Replace(arquivo, "\", "/"), pastaUpdate & "\" & arquivo, pBarArquivo, Nothing, Nothing, False, "", "", "")
                         If erro <> "" Then Exit For
                         pBarGeral.PerformStep()
                     Next

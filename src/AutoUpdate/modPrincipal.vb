@@ -44,7 +44,7 @@ Namespace Global.AutoUpdate
         Private Sub VerificaAtualizacao()
             Try
                 Dim arquivoTemporario As String = Path.GetTempFileName()
-                Dim erro As String = Launcher.modPrincipal.DownloadFile(strCaminhoVerificacao & strAssemblyName & "/update.dat", arquivoTemporario, Nothing, Nothing, Nothing, 0, "", "", "")
+                Dim erro As String = Launcher.modPrincipal.DownloadFile(strCaminhoVerificacao & strAssemblyName & "/update.dat", arquivoTemporario, Nothing, Nothing, Nothing, False, "", "", "")
                 If erro <> "" Then
                     File.Delete(arquivoTemporario)
                     strMensagemErro = erro
