@@ -188,7 +188,6 @@ Public Class frmCadastroPermissoes
         Catch ex As Exception
         End Try
 
-        Sql = ""
         Sql = "INSERT INTO `" & mySqlDataBase & "`.`permissao_menu_det` SET "
         Sql &= "`id_sistema` = " & Strings.Left(cbSistemas.SelectedItem, 2) & ", "
         Sql &= "`id_detalhe` = " & my_serial & ", "

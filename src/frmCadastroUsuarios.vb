@@ -537,14 +537,14 @@ Public Class frmCadastroUsuarios
         Dim mySql As String = ""
         Dim rs As New ADODB.Recordset
         Dim empresas As String = ""
-        Dim empInit As Integer = 0
-        Dim lastGroup As String = ""
-        Dim curGroup As Integer = 0
+        Dim grupoAnterior As Integer = 0
+        Dim grupoAtual As String = ""
+        Dim registrosLidos As Integer = 0
         Dim sistInit As Integer = 0
         Dim permInit As Integer = 0
         Dim sistName As String = ""
         Dim permName As String = ""
-        Dim executarDML As Boolean = True
+        Dim haRegistro As Boolean = True
 
         mySql = "SELECT `usuarios_empresas`.`id_usuario`, `usuarios_empresas`.`empresa`, `usuarios_empresas`.`id_sistema`,"
         mySql = mySql & " `permissao_menu`.`descricao`, `permissao_menu`.`id_permissao`, `sistemas`.nome"
@@ -558,17 +558,17 @@ Public Class frmCadastroUsuarios
         If Consultar(mySql, rs) Then
             If rs.RecordCount > 0 Then
 
-                While executarDML = True
+                While haRegistro = True
 
                     If rs.EOF Then
-                        executarDML = False
+                        haRegistro = False
                     End If
 
-                    If executarDML = True Then
-                        lastGroup = rs.Fields("id_usuario").Value & rs.Fields("id_sistema").Value
+                    If haRegistro = True Then
+                        grupoAtual = rs.Fields("id_usuario").Value & rs.Fields("id_sistema").Value
                     End If
 
-                    If (lastGroup <> empInit And curGroup > 0) Or executarDML = False Then
+                    If (grupoAtual <> grupoAnterior And registrosLidos > 0) Or haRegistro = False Then
                         lv_acessos = lvAcessos.Items.Add(sistInit)
                         lv_acessos.SubItems.Add(Format(sistInit, "00") & ". " & sistName)
                         lv_acessos.SubItems.Add(Format(permInit, "00") & ". " & permName)
@@ -576,8 +576,8 @@ Public Class frmCadastroUsuarios
                         empresas = ""
                     End If
 
-                    If executarDML = True Then
-                        empInit = lastGroup
+                    If haRegistro = True Then
+                        grupoAnterior = grupoAtual
 
                         sistInit = rs.Fields("id_sistema").Value
                         permInit = rs.Fields("id_permissao").Value
@@ -585,7 +585,7 @@ Public Class frmCadastroUsuarios
                         permName = rs.Fields("descricao").Value
                         empresas = empresas & rs.Fields("empresa").Value & ";"
 
-                        curGroup += 1
+                        registrosLidos += 1
                         rs.MoveNext()
                     End If
 

@@ -11,7 +11,7 @@ Public Class frmConfiguracoes
 
     Private Sub frmConfiguracoes_KeyPress(sender As Object, e As System.Windows.Forms.KeyPressEventArgs) Handles Me.KeyPress
         ' KeyPreview is on, so Escape closes the form even when a child control has focus.
-        If e.KeyChar.ToString = Chr(27) Then Me.Close()
+        If e.KeyChar = Chr(Keys.Escape) Then Me.Close()
     End Sub
 
     Private Sub frmConfiguracoes_Load(sender As System.Object, e As System.EventArgs) Handles Me.Load
@@ -141,8 +141,7 @@ Public Class frmConfiguracoes
     Private Sub lvParametros_KeyDown(sender As Object, e As System.Windows.Forms.KeyEventArgs) Handles lvParametros.KeyDown
         Dim strSql As String = ""
 
-        ' 13 is Enter (open for edit) and 46 is Delete.
-        If e.KeyValue = 13 Then
+        If e.KeyValue = Keys.Enter Then
             If lvParametros.SelectedItems.Count > 0 Then
                 Me.Enabled = False
                 frmConfiguracoesEdit.novoParametro = False
@@ -150,7 +149,7 @@ Public Class frmConfiguracoes
                 frmConfiguracoesEdit.Show(Me)
             End If
 
-        ElseIf e.KeyValue = 46 Then
+        ElseIf e.KeyValue = Keys.Delete Then
             If lvParametros.SelectedItems.Count > 0 Then
                 If MsgBox("Tem certeza de que deseja excluir o parâmetro selecionado?", MsgBoxStyle.Question + MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
                     strSql = "DELETE FROM `" & modPrincipal.mySqlDataBase & "`.configuracao WHERE parametro = '" & EscaparSql(lvParametros.SelectedItems(0).SubItems(0).Text) & "' "

@@ -4,7 +4,7 @@ Public Class frmExportacaoTabelaExcel
         Me.Close()
     End Sub
 
-    Private Sub frmImportacaoTabelaExcel_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmExportacaoTabelaExcel_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         If Conectar(mySqlHostName, mySqlPort, mySqlDataBase, mySqlUserName, mySqlPassWord) Then
             CarregarBD()
         Else
@@ -42,7 +42,7 @@ Public Class frmExportacaoTabelaExcel
                 Do While Not rst.EOF
                     ' MySQL names the SHOW TABLES result column "Tables_in_" plus the database
                     ' name, so the raw, unquoted database name is used here.
-                    Me.cmbTabela.Items.Add(rst.Fields("Tables_in_" & Me.cmbBD.Text & "").Value.ToString)
+                    Me.cmbTabela.Items.Add(rst.Fields("Tables_in_" & Me.cmbBD.Text).Value.ToString)
                     rst.MoveNext()
                 Loop
             End If
@@ -115,7 +115,7 @@ Public Class frmExportacaoTabelaExcel
                         For coluna As Integer = 0 To cont - 1
                             ' Row 0 holds the headers, so data starts at row 1. A database NULL is
                             ' written as 0, not as an empty cell.
-                            excelFile.Worksheets("Plan1").Cells(cont2 + 1, coluna).Value = IIf(IsDBNull(rst.Fields(rst.Fields(coluna).Name.ToString).Value), 0, rst.Fields(rst.Fields(coluna).Name.ToString).Value)
+                            excelFile.Worksheets("Plan1").Cells(cont2 + 1, coluna).Value = IIf(IsDBNull(rst.Fields(rst.Fields(coluna).Name).Value), 0, rst.Fields(rst.Fields(coluna).Name).Value)
                         Next
                         cont2 = cont2 + 1
                         Me.pgb.Value += 1

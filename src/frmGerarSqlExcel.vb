@@ -14,7 +14,7 @@ Public Class frmGerarSqlExcel
 
         If FolderBrowserDialog1.ShowDialog() = DialogResult.OK Then
             ' Two exports started in the same second get the same file name.
-            nomeArquivo = FolderBrowserDialog1.SelectedPath.ToString & "\SQL " & Format(Now(), "yyyyMMdd") & " " & Format(Now(), "HHmmss") & ".xls"
+            nomeArquivo = FolderBrowserDialog1.SelectedPath & "\SQL " & Format(Now(), "yyyyMMdd") & " " & Format(Now(), "HHmmss") & ".xls"
         Else
             Exit Sub
         End If

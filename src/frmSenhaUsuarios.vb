@@ -7,24 +7,24 @@ Public Class frmSenhaUsuarios
         sql &= "FROM `" & mySqlDataBase & "`.`usuarios` "
         If Conectar(mySqlHostName, mySqlPort, mySqlDataBase, mySqlUserName, mySqlPassWord) AndAlso Consultar(sql, rs) = True Then
             Do While rs.EOF = False
-                With ListView1().Items
+                With ListView1.Items
                     .Add(rs.Fields(0).Value)
                 End With
-                ListView1().Items(ListView1().Items.Count - 1).SubItems.Add(rs.Fields(1).Value.ToString)
-                ListView1().Items(ListView1().Items.Count - 1).SubItems.Add(rs.Fields(2).Value.ToString)
+                ListView1.Items(ListView1.Items.Count - 1).SubItems.Add(rs.Fields(1).Value.ToString)
+                ListView1.Items(ListView1.Items.Count - 1).SubItems.Add(rs.Fields(2).Value.ToString)
 
-                ListView1().Items(ListView1().Items.Count - 1).SubItems.Add(Crypt(rs.Fields(3).Value.ToString))
-                ListView1().Items(ListView1().Items.Count - 1).SubItems.Add(rs.Fields(4).Value.ToString)
-                ListView1().Items(ListView1().Items.Count - 1).SubItems.Add(rs.Fields(5).Value.ToString)
-                ListView1().Items(ListView1().Items.Count - 1).SubItems.Add(rs.Fields(6).Value.ToString)
-                ListView1().Items(ListView1().Items.Count - 1).BackColor = IIf(ListView1().Items.Count Mod 2 = 1, Color.White, Color.WhiteSmoke)
+                ListView1.Items(ListView1.Items.Count - 1).SubItems.Add(Crypt(rs.Fields(3).Value.ToString))
+                ListView1.Items(ListView1.Items.Count - 1).SubItems.Add(rs.Fields(4).Value.ToString)
+                ListView1.Items(ListView1.Items.Count - 1).SubItems.Add(rs.Fields(5).Value.ToString)
+                ListView1.Items(ListView1.Items.Count - 1).SubItems.Add(rs.Fields(6).Value.ToString)
+                ListView1.Items(ListView1.Items.Count - 1).BackColor = IIf(ListView1.Items.Count Mod 2 = 1, Color.White, Color.WhiteSmoke)
                 rs.MoveNext()
             Loop
             rs.Close()
         End If
 
         'Ajusta a largura da coluna
-        ListView1().AutoResizeColumns(ColumnHeaderAutoResizeStyle.HeaderSize)
+        ListView1.AutoResizeColumns(ColumnHeaderAutoResizeStyle.HeaderSize)
 
     End Sub
 

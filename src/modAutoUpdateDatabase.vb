@@ -2,14 +2,12 @@ Module modAutoUpdateDatabase
 
     Sub UpdateDatabase()
         Dim sql As String = ""
-        Dim dbUp As String = ""
         Dim dbFile As String
         Dim FNum As Integer
-        Dim reading_sql As Boolean = False
 
-        Dim Counter As Integer
+        Dim versao As Integer
 
-        Dim htmp As String
+        Dim linha As String
         dbFile = My.Application.Info.DirectoryPath & "\" & "db_update.txt"
         FNum = FreeFile()
         Dim lastDB = GetConfig("sistema.launcher.versaoBancoDados")
@@ -20,14 +18,14 @@ Module modAutoUpdateDatabase
         If Dir(dbFile) <> "" Then
             FileOpen(FNum, dbFile, OpenMode.Input)
             Do While Not EOF(FNum)
-                htmp = LineInput(FNum)
-                htmp = Trim(htmp)
-                If Len(htmp) > 0 Then
+                linha = LineInput(FNum)
+                linha = Trim(linha)
+                If Len(linha) > 0 Then
                     'se detectar o comando de inicio
-                    If Left(htmp, 9) = "--- BEG #" Then
-                        Counter = Mid(htmp, 11, 4)
-                    ElseIf Counter > lastDB Then
-                        If Left(htmp, 7) = "--- END" Then
+                    If Left(linha, 9) = "--- BEG #" Then
+                        versao = Mid(linha, 11, 4)
+                    ElseIf versao > lastDB Then
+                        If Left(linha, 7) = "--- END" Then
                             'Executa a última instrução de atualização do arquivo; se falhar, o bloco não é registrado e roda de novo no próximo login
                             If Trim(sql) <> "" Then
                                 Try
@@ -36,11 +34,10 @@ Module modAutoUpdateDatabase
 
                                 End Try
                             End If
-                            lastDB = Counter
-                            SetConfig("sistema.launcher.versaoBancoDados", Counter, "Última atualização do banco de dados")
-                            reading_sql = False
+                            lastDB = versao
+                            SetConfig("sistema.launcher.versaoBancoDados", versao, "Última atualização do banco de dados")
                             sql = ""
-                        ElseIf htmp = "/" And Trim(sql) <> "" Then
+                        ElseIf linha = "/" And Trim(sql) <> "" Then
                             'Executa uma instrução de atualização do arquivo; se falhar, as seguintes não rodam
                             Try
                                 If Not Executar(sql) Then Exit Do
@@ -49,7 +46,7 @@ Module modAutoUpdateDatabase
                             End Try
                             sql = ""
                         Else
-                            sql &= htmp & vbLf & vbCr
+                            sql &= linha & vbLf & vbCr
                         End If
                     End If
                 End If
